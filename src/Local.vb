@@ -1,0 +1,17 @@
+Public Class Local
+    Public Shared Function StringToFloat(ByVal floatstring As String) As Single
+        Try
+            Return System.Convert.ToSingle(floatstring, System.Globalization.CultureInfo.InvariantCulture)
+        Catch
+            ' If invariant parsing fails, retry in the current culture with points turned into
+            ' commas.
+            Return System.Convert.ToSingle(floatstring.Replace(".", ","))
+        End Try
+    End Function
+
+    Public Shared Function FloatToString(ByVal value As Single) As String
+        ' Formats in the current culture, so a comma decimal mark is swapped for a point.
+        Return value.ToString().Replace(",", ".")
+    End Function
+
+End Class
