@@ -3,6 +3,30 @@
 ''' unless given. Only 0, 7 and 8 change what getDefinition and getLink write.
 ''' </summary>
 Class Entity
+    ''' <summary>
+    ''' Squad categories, as Mission.AddNewUnits names them.
+    ''' </summary>
+    Public Enum Categories
+        HumanRifleman = 0
+        HumanAssault = 1
+        HumanEngineer = 2
+        HumanParatrooper = 3
+        HumanCommando = 4
+    End Enum
+    ''' <summary>
+    ''' Vehicle categories: 0 gun, 1 motorized, 2 mechanized, 3 to 5 armored, 6 the infantry
+    ''' flag's type, 7 tow truck, 8 aircraft. Humans carry -1.
+    ''' </summary>
+    Public Const CATEGORY_INFANTRY_BATTALION As Integer = -1
+    Public Const CATEGORY_ARTILLERY As Integer = 0
+    Public Const CATEGORY_MOTORIZED As Integer = 1
+    Public Const CATEGORY_MECHANIZED As Integer = 2
+    Public Const CATEGORY_TANK_UNITS_LIGHT As Integer = 3
+    Public Const CATEGORY_TANK_UNITS_MEDIUM As Integer = 4
+    Public Const CATEGORY_TANK_UNITS_HEAVY As Integer = 5
+    Public Const CATEGORY_INFANTRY_SQUAD As Integer = 6
+    Public Const CATEGORY_TRUCK_TRANSPORT As Integer = 7
+    Public Const CATEGORY_AIR_FORCE As Integer = 8
     Private _human As Boolean
     Private _category As Integer = -1
     Private _type As String
