@@ -72,7 +72,7 @@ Friend Class FileHandlerXML
   If Not node.SelectSingleNode("day") Is Nothing Then
    d = Convert.ToInt32(node.SelectSingleNode("day").InnerText)
   End If
-  getDateTime = New Date(y, m, 1)
+  getDateTime = New Date(y, m, d)
  End Function
 
  ''' <summary>

@@ -647,7 +647,7 @@ Partial Class MainForm
         Dim maps As Array = System.IO.Directory.GetFiles(".\maps")
         Dim i_cont As Integer
         For i As Integer = 0 To maps.Length - 1
-            maps(i) = maps(i).Substring(maps(i).LastIndexOf("\") + 1)
+            maps(i) = Path.GetFileName(maps(i))
         Next
         For i As Integer = 0 To maps.Length - 1
             i_cont = maps(i).LastIndexOf(".")
@@ -911,7 +911,7 @@ Partial Class MainForm
     Public Sub MappeSelectedIndexChanged(ByVal sender As Object, ByVal e As EventArgs)
         ' Image.FromFile keeps the jpg open while the image is shown, and throws when the file is
         ' missing.
-        pictureBox1.Image = Image.FromFile(".\maps\" + sender.Text + ".jpg")
+        pictureBox1.Image = Image.FromFile(Path.Combine("maps", sender.Text + ".jpg"))
 
         Dim stringaTerrain As String
         For i As Integer = 0 To _mapmanager._maps.Count - 1

@@ -1,0 +1,94 @@
+Public Class NewCampaignTests
+    <Fact>
+    Public Sub StartNewCampaignWritesTheMissionTheMapAndTheBriefing()
+        Stage.Create()
+        Dim form As MainForm = Stage.OpenMainForm()
+        Dim calendar As MonthCalendar = Stage.Find(Of MonthCalendar)(form, "calendar")
+        Dim before As Date = calendar.SelectionStart
+
+        Stage.Find(Of Button)(form, "btnNewMission").PerformClick()
+
+        Dim mission As String = File.ReadAllText(Path.Combine("mission", "0.mi"))
+        Assert.Contains("{mission", mission)
+        Assert.Contains("{Player 1}", mission)
+        Assert.Contains("{Player 2}", mission)
+        Assert.Contains("{Tags ""pointer"" ""pointer2""", mission)
+        Assert.Contains("{""t2""", mission)
+        Assert.Contains("{waypoints", mission)
+        Assert.Contains(vbTab & vbTab & "{Squad", mission)
+        Assert.Contains("{CameraBound", File.ReadAllText(Path.Combine("mission", "map")))
+        Dim briefing As String = File.ReadAllText(Path.Combine("game", "mods", "DCG-vbnet", "localization", "mission", "single", "3", "0-0-training.lng"))
+        Assert.Contains("{""briefing"" ""GERMAN Forces", briefing)
+        Assert.Contains("SOVIET Forces", briefing)
+        Assert.StartsWith("GERMAN Forces", Stage.Find(Of TextBox)(form, "order_batt_").Text)
+        Dim days As Integer = (calendar.SelectionStart - before).Days
+        Assert.InRange(days, 2, 5)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub NoArmyTypeTickedStopsTheCampaignWithAMessage()
+        Stage.Create()
+        Dim form As MainForm = Stage.OpenMainForm()
+        For Each name As String In New String() {"fanteria", "motorizzata", "meccanizzata", "corazzata"}
+            Stage.Find(Of CheckBox)(form, name).Checked = False
+        Next
+
+        Dim shown As String = Stage.AnswerMessageBox(Sub() Stage.Find(Of Button)(form, "btnNewMission").PerformClick())
+
+        Assert.Equal("Army selection for Uman", shown)
+        Assert.DoesNotContain("{mission", File.ReadAllText(Path.Combine("mission", "0.mi")))
+        form.Close()
+    End Sub
+End Class
+
+Public Class MapChoiceTests
+    <Theory>
+    <InlineData(0, 3, "1942-04-15", "tobruk")>
+    <InlineData(3, 2, "1943-01-15", "kharkov")>
+    <InlineData(1, 3, "1944-10-10", "rhine")>
+    <InlineData(1, 3, "1944-07-01", "bocage")>
+    Public Sub TheFrontAndSeasonOfTheDateAndNationsChooseTheMap(ByVal player As Integer, ByVal computer As Integer, ByVal day As String, ByVal expected As String)
+        Stage.Create()
+        Dim form As MainForm = Stage.OpenMainForm()
+        Stage.Find(Of ComboBox)(form, "cboPlayer").SelectedIndex = player
+        Stage.Find(Of ComboBox)(form, "cboComputer").SelectedIndex = computer
+        Stage.Find(Of MonthCalendar)(form, "calendar").SetDate(Date.Parse(day))
+
+        Stage.Find(Of Button)(form, "btnNewMission").PerformClick()
+
+        Assert.Equal(expected, Stage.Find(Of ComboBox)(form, "mappe").Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub MapLockKeepsTheChosenTheatre()
+        Stage.Create()
+        Dim form As MainForm = Stage.OpenMainForm()
+        Stage.Find(Of ComboBox)(form, "mappe").SelectedItem = "kharkov"
+        Stage.Find(Of CheckBox)(form, "bloccamappa").Checked = True
+
+        Stage.Find(Of Button)(form, "btnNewMission").PerformClick()
+
+        Assert.Contains("{CameraBound -3000 -3000 3000 3000}", File.ReadAllText(Path.Combine("mission", "map")))
+        Assert.Equal("kharkov", Stage.Find(Of ComboBox)(form, "mappe").Text)
+        form.Close()
+    End Sub
+
+    <Fact>
+    Public Sub RandomTacticalGroupDrawsTheArmyTypesItself()
+        Stage.Create()
+        Dim form As MainForm = Stage.OpenMainForm()
+        For Each name As String In New String() {"fanteria", "motorizzata", "meccanizzata", "corazzata", "fanteria2", "meccanizzata2", "corazzata2"}
+            Stage.Find(Of CheckBox)(form, name).Checked = False
+        Next
+        Stage.Find(Of CheckBox)(form, "gruppo_tattico").Checked = True
+
+        Dim shown As String = Stage.AnswerMessageBox(Sub() Stage.Find(Of Button)(form, "btnNewMission").PerformClick())
+
+        Assert.Null(shown)
+        Assert.Contains("{mission", File.ReadAllText(Path.Combine("mission", "0.mi")))
+        Assert.Matches("(Company|Battalion|Regiment|Brigade) level", Stage.Find(Of TextBox)(form, "order_batt_").Text)
+        form.Close()
+    End Sub
+End Class
