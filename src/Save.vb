@@ -306,7 +306,7 @@ NxtFor:
                         Dim mem As Entity = _mission.getEntityManager.findEntity(pi)
                         If Not mem Is Nothing Then
                             squad.AddMember(mem)
-                            If mem.MID = cmd Then squad.Commander = si
+                            If mem.MID = cmd Then squad.Commander = squad.getCount - 1
                         End If
                     Next
                     ' Squads whose actors were all left out are not added.

@@ -477,7 +477,7 @@ Sub SquadsSelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventAr
 		nome_mezzo_sq.Text = squadre(squads.SelectedIndex)._members.item(0).parent.type + " [" + unitMid + "]"
 		' The icon path is the game folder, then MODS, then the main form's caption, then icon,
 		' then the file. Image.FromFile throws if that file is missing.
-		mezzo.Image = System.Drawing.Image.FromFile(MainForm._fowfolder + "\MODS\" + MainForm.Text + "\icon\" + [type])
+		mezzo.Image = System.Drawing.Image.FromFile(IO.Path.Combine(MainForm._fowfolder, "MODS", MainForm.Text, "icon", [type]))
 		If squadre(squads.SelectedIndex)._members.item(0).parent.category = Entity.CATEGORY_ARTILLERY Then
 			
 			For j = 0 To restanti.Count - 1
@@ -487,7 +487,7 @@ Sub SquadsSelectedIndexChanged(ByVal sender As Object, ByVal e As System.EventAr
 						[type] = restanti(j).type + ".jpg"
 						unitMid = restanti(j).mid
 						nome_traino.Text = restanti(j).type + " [" + unitMid + "]"
-						traino.Image = System.Drawing.Image.FromFile(MainForm._fowfolder + "\MODS\" + MainForm.Text + "\icon\" + [type])
+						traino.Image = System.Drawing.Image.FromFile(IO.Path.Combine(MainForm._fowfolder, "MODS", MainForm.Text, "icon", [type]))
 						
 						Exit For
 					End If
@@ -587,9 +587,10 @@ Sub ReinforcementsFormClosed(ByVal sender As Object, ByVal e As System.Windows.F
 	Dim nodo() As TreeNode
 	Dim nomeid As Integer
 	Dim m As Integer
+	Dim total As Integer = restanti.Count
 	For k = 0 To _mission.superst
-        ' Searches for a node whose key equals k as text. Only the first match is used.
-        nodo = Superstiti.Nodes.Find(k, True)
+        ' A node's key is its entity's MID, and entity k has MID k + 1. Only the first match is used.
+        nodo = Superstiti.Nodes.Find(k + 1, True)
 		If (nodo.GetLength(vero) > 0) Then
 			If nodo(0).Checked = False Then
 				nomeid = (nodo(0).Name)
@@ -605,11 +606,10 @@ Sub ReinforcementsFormClosed(ByVal sender As Object, ByVal e As System.Windows.F
 			End If
 		End If
 	Next
-	' The upper bound is read once, after the first loop has already removed entities from the
-	' shared list.
-	For k = _mission.superst + 1 To restanti.Count - 1
+	' The upper bound is the count taken before the first loop removed entities from the shared list.
+	For k = _mission.superst + 1 To total - 1
 		
-        nodo = Rinforzi.Nodes.Find(k, True)
+        nodo = Rinforzi.Nodes.Find(k + 1, True)
 		If (nodo.GetLength(vero) > 0) Then
 			If nodo(0).Checked = False Then
 				nomeid = nodo(0).Name

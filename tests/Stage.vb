@@ -19,7 +19,7 @@ Module Stage
             CopyFolder(Path.Combine(StubsFolder, name), name)
         Next
         Dim text As String = File.ReadAllText(Path.Combine(BaseFolder, "Settings.xml"))
-        text = System.Text.RegularExpressions.Regex.Replace(text, "\.\.\\\.\.\\\.\.\\\.\.\\stubs", ".")
+        text = text.Replace("../../../../stubs", ".")
         For i As Integer = 0 To settings.Length - 1 Step 2
             text = text.Replace(settings(i), settings(i + 1))
         Next
