@@ -508,8 +508,9 @@ End Sub
 
 Sub SuperstitiAfterCheck(sender As Object, e As System.Windows.Forms.TreeViewEventArgs)
 
-' Only user clicks are charged or refunded. Programmatic changes, including the uncheck and child
-' cascade below, arrive with Action Unknown and are skipped.
+' Only user clicks are charged or refunded. Programmatic changes, such as the child cascade below,
+' arrive with Action Unknown and are skipped; Mono gives a change to the clicked node itself the
+' click's action, so a refused node is unticked with the handler detached.
 If e.Action <> TreeViewAction.Unknown Then
 
 	If e.Node.GetNodeCount(True) > 0 Then
@@ -526,7 +527,9 @@ If e.Action <> TreeViewAction.Unknown Then
                     _mission.productionreserve -= (restanti.Item(e.Node.Name - 1).cost / 2)
                 Else
                     MessageBox.Show("Insufficient Funds!")
+                    RemoveHandler Superstiti.AfterCheck, AddressOf SuperstitiAfterCheck
                     e.Node.Checked = False
+                    AddHandler Superstiti.AfterCheck, AddressOf SuperstitiAfterCheck
                     Exit Sub
                 End If
             Else
@@ -561,7 +564,9 @@ Sub RinforziAfterCheck(sender As Object, e As System.Windows.Forms.TreeViewEvent
                     _mission.productionreserve -= restanti.Item(e.Node.Name - 1).cost
                 Else
                     MessageBox.Show("Insufficient Funds!")
+                    RemoveHandler Rinforzi.AfterCheck, AddressOf RinforziAfterCheck
                     e.Node.Checked = False
+                    AddHandler Rinforzi.AfterCheck, AddressOf RinforziAfterCheck
                     Exit Sub
                 End If
             Else

@@ -123,12 +123,16 @@ Public Class RosterTests
     End Function
 
     ''' <summary>
-    ''' Ticks or unticks a node as a mouse click does.
+    ''' Clicks the node's check box with the mouse, where Mono's TreeView draws it.
     ''' </summary>
     Private Sub Click(ByVal roster As reinforcements, ByVal node As TreeNode)
-        node.Checked = Not node.Checked
-        Dim args As New TreeViewEventArgs(node, TreeViewAction.ByMouse)
-        If node.TreeView.Name = "Superstiti" Then roster.SuperstitiAfterCheck(node.TreeView, args) Else roster.RinforziAfterCheck(node.TreeView, args)
+        Const Hidden As Reflection.BindingFlags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim tree As TreeView = node.TreeView
+        tree.ExpandAll()
+        node.EnsureVisible()
+        Dim left As Integer = CInt(GetType(TreeView).GetMethod("CheckBoxLeft", Hidden).Invoke(tree, New Object() {node}))
+        Dim args As New MouseEventArgs(MouseButtons.Left, 1, left + 3, node.Bounds.Y + node.Bounds.Height \ 2, 0)
+        GetType(Control).GetMethod("OnMouseDown", Hidden).Invoke(tree, New Object() {args})
     End Sub
 
     Private Function Texts(ByVal nodes As TreeNodeCollection) As String()
