@@ -38,6 +38,25 @@ Public Class MainFormTests
         form.Close()
     End Sub
 
+    <Fact>
+    Public Sub TheSettingsDialogGivesTheFoldersAndVisibilityOfTheNextMission()
+        Stage.Create()
+        Directory.CreateDirectory("other")
+        Dim form As MainForm = Stage.OpenMainForm()
+
+        Stage.WhenOpened(Function(open) TypeOf open Is frmSettings,
+                         Sub(open)
+                             Dim settings As frmSettings = CType(open, frmSettings)
+                             settings.txtFolderMission.Text = ".\other"
+                             settings.chkFogofWar.Checked = False
+                         End Sub,
+                         Sub() Stage.Find(Of Button)(form, "btnSettings").PerformClick())
+        Stage.Find(Of Button)(form, "btnNewMission").PerformClick()
+
+        Assert.Contains(vbTab & "{Fog 0}", File.ReadAllText(Path.Combine("other", "0.mi")))
+        form.Close()
+    End Sub
+
     <Theory>
     <InlineData("True", 2, "1941-06-21")>
     <InlineData("True", 1, "1941-12-07")>

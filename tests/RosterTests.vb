@@ -105,20 +105,7 @@ Public Class RosterTests
         Stage.Create(settings)
         Dim form As MainForm = Stage.OpenMainForm()
         File.SetLastWriteTime(Path.Combine("save", "mission.scn"), Date.Now)
-        Dim timer As New Timer With {.Interval = 100}
-        AddHandler timer.Tick, Sub()
-                                   For Each open As Form In Application.OpenForms
-                                       If TypeOf open Is reinforcements Then
-                                           timer.Stop()
-                                           onRoster(CType(open, reinforcements))
-                                           open.Close()
-                                           Exit For
-                                       End If
-                                   Next
-                               End Sub
-        timer.Start()
-        form.timer1_Tick(Nothing, Nothing)
-        timer.Stop()
+        Stage.WhenOpened(Function(open) TypeOf open Is reinforcements, Sub(open) onRoster(CType(open, reinforcements)), Sub() form.timer1_Tick(Nothing, Nothing))
         Return form
     End Function
 

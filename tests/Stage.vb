@@ -45,18 +45,27 @@ Module Stage
     End Function
 
     ''' <summary>
-    ''' Runs the action and answers the first message box it shows with OK; returns its caption and
-    ''' text, or Nothing when none was shown.
+    ''' Runs the action and answers the first message box it shows with OK; returns its caption, or
+    ''' Nothing when none was shown.
     ''' </summary>
     Public Function AnswerMessageBox(ByVal action As Action) As String
         Dim shown As String = Nothing
+        WhenOpened(Function(open) open.GetType().Name = "MessageBoxForm", Sub(open) shown = open.Text, action)
+        Return shown
+    End Function
+
+    ''' <summary>
+    ''' Runs the action; when it opens a window that isIt picks, hands that window to onOpen and
+    ''' then closes it.
+    ''' </summary>
+    Public Sub WhenOpened(ByVal isIt As Func(Of Form, Boolean), ByVal onOpen As Action(Of Form), ByVal action As Action)
         Dim timer As New Timer With {.Interval = 100}
         AddHandler timer.Tick, Sub()
                                    For Each open As Form In Application.OpenForms
-                                       If open.GetType().Name = "MessageBoxForm" Then
-                                           shown = open.Text
-                                           open.Close()
+                                       If isIt(open) Then
                                            timer.Stop()
+                                           onOpen(open)
+                                           open.Close()
                                            Exit For
                                        End If
                                    Next
@@ -64,8 +73,7 @@ Module Stage
         timer.Start()
         action()
         timer.Stop()
-        Return shown
-    End Function
+    End Sub
 
     Private Sub CopyFolder(ByVal source As String, ByVal target As String)
         Directory.CreateDirectory(target)
