@@ -488,6 +488,9 @@ Partial Class MainForm
         Dim frankreich As New DateTime(1940, 5, 10)
         Dim usssr As New DateTime(1941, 6, 21)
         Dim usa As New DateTime(1941, 12, 7)
+        ' Mono raises DateChanged when a new MinDate moves the selection, which would run this
+        ' again on the moved date and put MinDate back, so the handler is detached meanwhile.
+        RemoveHandler calendar.DateChanged, AddressOf calendar_DateChanged
         If _storico Then
             ' Historical mode only: the first nation, in English, American, Soviet, German order,
             ' whose entry date is still after the selection sets MinDate. Example: English against
@@ -507,6 +510,7 @@ Partial Class MainForm
         Else
             calendar.MinDate = start1939
         End If
+        AddHandler calendar.DateChanged, AddressOf calendar_DateChanged
     End Sub
 
     ''' <summary>

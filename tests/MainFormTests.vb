@@ -72,6 +72,7 @@ Public Class MainFormTests
         calendar.SetDate(New Date(1940, 6, 1))
 
         Assert.Equal(Date.Parse(earliest), calendar.SelectionStart)
+        Assert.Equal(If(earliest = "1940-06-01", New Date(1939, 9, 1), Date.Parse(earliest)), calendar.MinDate)
         form.Close()
     End Sub
 End Class

@@ -34,10 +34,12 @@ Public Class NewCampaignTests
             Stage.Find(Of CheckBox)(form, name).Checked = False
         Next
 
+        Dim before As String = File.ReadAllText(Path.Combine("mission", "0.mi"))
+
         Dim shown As String = Stage.AnswerMessageBox(Sub() Stage.Find(Of Button)(form, "btnNewMission").PerformClick())
 
         Assert.Equal("Army selection for Uman", shown)
-        Assert.DoesNotContain("{mission", File.ReadAllText(Path.Combine("mission", "0.mi")))
+        Assert.Equal(before, File.ReadAllText(Path.Combine("mission", "0.mi")))
         form.Close()
     End Sub
 End Class
