@@ -7,7 +7,7 @@ Public Class AvailabilityTests
     <InlineData("1944-09-01", False)>
     Public Sub VehiclesServeFromTheirFirstToTheirLastDay(ByVal day As String, ByVal expected As Boolean)
         Dim german As New Player(0, 1, Player.Germany)
-        german.AddTypes(vehicles, squads, Date.Parse(day), AllFlags())
+        german.AddTypes(vehicles, squads, Date.Parse(day), Stage.AllFlags())
 
         Assert.Equal(expected, Types(german.VehicleTypes).Contains("pz6e"))
         Assert.True(Types(german.VehicleTypes).Contains("pz4g"))
@@ -16,7 +16,7 @@ Public Class AvailabilityTests
 
     <Fact>
     Public Sub OnlyTheTickedArmyTypesServe()
-        Dim flags As ArrayList = AllFlags()
+        Dim flags As ArrayList = Stage.AllFlags()
         flags(3) = False
         flags(4) = False
         Dim german As New Player(0, 1, Player.Germany)
@@ -36,9 +36,9 @@ Public Class AvailabilityTests
     <Fact>
     Public Sub DatedSquadsServeInTheirRangeAndUndatedOnesAlways()
         Dim before As New Player(0, 1, Player.Germany)
-        before.AddTypes(vehicles, squads, New Date(1942, 12, 31), AllFlags())
+        before.AddTypes(vehicles, squads, New Date(1942, 12, 31), Stage.AllFlags())
         Dim after As New Player(0, 1, Player.Germany)
-        after.AddTypes(vehicles, squads, New Date(1943, 1, 1), AllFlags())
+        after.AddTypes(vehicles, squads, New Date(1943, 1, 1), Stage.AllFlags())
 
         Assert.Equal(2, before.SquadTypes.Count)
         Assert.Equal(3, after.SquadTypes.Count)
@@ -48,14 +48,6 @@ Public Class AvailabilityTests
         Dim xml As New FileHandlerXML(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, filename))
         xml.ReadXML()
         Return xml.getEntityTypes(path)
-    End Function
-
-    Private Shared Function AllFlags() As ArrayList
-        Dim flags As New ArrayList
-        For i As Integer = 0 To 19
-            flags.Add(True)
-        Next
-        Return flags
     End Function
 
     Private Shared Function Types(ByVal list As ArrayList) As List(Of String)

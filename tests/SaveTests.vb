@@ -65,15 +65,11 @@ Public Class SaveTests
         form.umanobj = 3
         Dim vehicles As New FileHandlerXML("Vehicles.xml")
         vehicles.ReadXML()
-        Dim flags As New ArrayList
-        For i As Integer = 0 To 19
-            flags.Add(True)
-        Next
         Dim map As New Map(New Random(1), ".\mission\map", ".\game", "\resource\map.pak")
         map.setBound(Map.Right, 4000)
         map.setBound(Map.Bottom, 4000)
         Dim mission As New Mission(".\mission\0.mi", map, New Date(1943, 5, 1), vehicles.getEntityTypes("/vehicles/vehicle"))
-        mission.AddPlayer(1, Player.Germany).AddTypes(vehicles.getEntityTypes("/vehicles/vehicle"), New ArrayList, New Date(1943, 5, 1), flags)
+        mission.AddPlayer(1, Player.Germany).AddTypes(vehicles.getEntityTypes("/vehicles/vehicle"), New ArrayList, New Date(1943, 5, 1), Stage.AllFlags())
         mission.AddPlayer(2, Player.USSR)
         Dim saved As New Save(".\save\mission.scn", mission)
         Return mission

@@ -40,6 +40,17 @@ Module Stage
         Return form
     End Function
 
+    ''' <summary>
+    ''' The 20 tactical group flags of MainForm.newMission, all set.
+    ''' </summary>
+    Public Function AllFlags() As ArrayList
+        Dim flags As New ArrayList
+        For i As Integer = 0 To 19
+            flags.Add(True)
+        Next
+        Return flags
+    End Function
+
     Public Function Find(Of T As Control)(ByVal form As Form, ByVal name As String) As T
         Return CType(form.Controls.Find(name, True)(0), T)
     End Function
