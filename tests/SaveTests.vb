@@ -68,8 +68,9 @@ Public Class SaveTests
         Dim map As New Map(New Random(1), ".\mission\map", ".\game", "\resource\map.pak")
         map.setBound(Map.Right, 4000)
         map.setBound(Map.Bottom, 4000)
-        Dim mission As New Mission(".\mission\0.mi", map, New Date(1943, 5, 1), vehicles.getEntityTypes("/vehicles/vehicle"))
-        mission.AddPlayer(1, Player.Germany).AddTypes(vehicles.getEntityTypes("/vehicles/vehicle"), New ArrayList, New Date(1943, 5, 1), Stage.AllFlags())
+        Dim types As ArrayList = vehicles.getEntityTypes("/vehicles/vehicle")
+        Dim mission As New Mission(".\mission\0.mi", map, New Date(1943, 5, 1), types)
+        mission.AddPlayer(1, Player.Germany).AddTypes(types, New ArrayList, New Date(1943, 5, 1), Stage.AllFlags())
         mission.AddPlayer(2, Player.USSR)
         Dim saved As New Save(".\save\mission.scn", mission)
         Return mission

@@ -9,8 +9,8 @@ Module Stage
     ''' <summary>
     ''' Each pair of texts replaces the first with the second in the shipped settings.
     ''' </summary>
-    Public Function Create(ByVal ParamArray settings() As String) As String
-        Dim folder As String = WorkFolder.Create()
+    Public Sub Create(ByVal ParamArray settings() As String)
+        WorkFolder.Create()
         For Each name As String In New String() {"Vehicles.xml", "Squads.xml", "Maps.xml", "alarm.wav"}
             File.Copy(Path.Combine(BaseFolder, name), name)
         Next
@@ -27,8 +27,7 @@ Module Stage
         ' The save is older than the mission, as after a mission the game has not played yet.
         File.SetLastWriteTime(Path.Combine("save", "mission.scn"), Date.Today.AddHours(1))
         File.SetLastWriteTime(Path.Combine("mission", "0.mi"), Date.Today.AddHours(2))
-        Return folder
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Opens the program's main window, as My.MyApplication does.

@@ -6,12 +6,11 @@ Imports System.IO.Compression
 ''' The program reads its files from the working folder, so each test runs in a fresh one.
 ''' </summary>
 Module WorkFolder
-    Public Function Create() As String
+    Public Sub Create()
         Dim folder As String = Path.Combine(Path.GetTempPath(), "fow-tests", Guid.NewGuid().ToString("N"))
         Directory.CreateDirectory(folder)
         Environment.CurrentDirectory = folder
-        Return folder
-    End Function
+    End Sub
 
     ''' <summary>
     ''' Writes a zip archive with the given entry names and texts.
