@@ -108,7 +108,7 @@ Class Entity
     Public Sub New(ByVal human As Boolean, ByVal Type As String, ByVal Hex As Integer, ByVal player As Player, ByVal Mid As Integer, _
                    ByVal Category As Integer, ByVal Parent As Entity)
         ' A bomb gets no position or heading here. These are only written when Parent is Nothing
-        ' or Category is 7.
+        ' or Category is 0 or 7.
         _human = human
         _type = Type
         _hex = Hex
@@ -164,9 +164,9 @@ Class Entity
                   _type + """ " + _
                   getHex(_hex) + vbCrLf
         End If
-        ' Only parentless units and trailers write Position and xform. A crew member's place comes
-        ' from its seat Link.
-        If _parent Is Nothing Or _category = 7 Then
+        ' Parentless units, guns and their tows write Position and xform. A crew member's place
+        ' comes from its seat Link.
+        If _parent Is Nothing Or _category = 0 Or _category = 7 Then
             Definition += vbTab + vbTab + getPosition() + vbCrLf
             Definition += vbTab + vbTab + getTurn() + vbCrLf
         End If

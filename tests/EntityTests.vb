@@ -37,6 +37,7 @@ Public Class EntityTests
         Assert.Same(tow, gun.Parent)
         Assert.Equal(vbTab & "{LinkTrailer 0x8000 0x8006}", manager.getLink(0))
         Assert.Null(manager.getLink(1))
+        Assert.Contains("{Position 5 5}", gunDefinition)
         Assert.Contains("{Able ""-emit_on_attack"" ""-emit_passangers_on_enemy""}", gunDefinition)
         Assert.Contains("{Position 105 105}", towDefinition)
         Assert.Contains("{Able ""-emit_on_attack""}", towDefinition)
