@@ -1,10 +1,10 @@
 Public Class Local
     Public Shared Function StringToFloat(ByVal floatstring As String) As Single
         Try
-            Return System.Convert.ToSingle(floatstring, System.Globalization.CultureInfo.InvariantCulture)
+            Return Single.Parse(floatstring, System.Globalization.NumberStyles.Float, System.Globalization.CultureInfo.InvariantCulture)
         Catch
-            ' If invariant parsing fails, retry in the current culture with points turned into
-            ' commas.
+            ' If invariant parsing fails, as it does on a decimal comma, retry in the current
+            ' culture with points turned into commas.
             Return System.Convert.ToSingle(floatstring.Replace(".", ","))
         End Try
     End Function

@@ -83,6 +83,7 @@ Class Save : Inherits FileHandler
                     fb = New FileHandler(Nothing)
                     fb.FileArray.Add(com)
                     fillblank = fb.findSection("Chassis")
+                    If fillblank Is Nothing Then fillblank = ""
                     ' Dead units, broken chassis and chassis sections mentioning wheel are not
                     ' read.
                     If com.IndexOf("{Dead}") = -1 AndAlso fillblank.IndexOf("{Broken}") = -1 AndAlso fillblank.IndexOf("wheel") = -1 Then

@@ -1,7 +1,7 @@
 Public Class SaveTests
     Private Const Survivors As String =
         "{Entity ""pz4g"" 0x8120" & vbCrLf & vbTab & "{Chassis" & vbCrLf & vbTab & vbTab & "{FuelBag {Remain 12.3}}" & vbCrLf & vbTab & "}" & vbCrLf & vbTab & "{Player 1}" & vbCrLf & vbTab & "{MID 40}" & vbCrLf & "}" & vbCrLf &
-        "{Human ""humans/ger_tank_com"" 0x8124" & vbCrLf & vbTab & "{Chassis}" & vbCrLf & vbTab & "{Player 1}" & vbCrLf & vbTab & "{MID 41}" & vbCrLf & "}" & vbCrLf &
+        "{Human ""humans/ger_tank_com"" 0x8124" & vbCrLf & vbTab & "{Player 1}" & vbCrLf & vbTab & "{MID 41}" & vbCrLf & "}" & vbCrLf &
         "{Human ""humans/ger_rifle"" 0x8126" & vbCrLf & vbTab & "{Chassis}" & vbCrLf & vbTab & "{Dead}" & vbCrLf & vbTab & "{Player 1}" & vbCrLf & vbTab & "{MID 42}" & vbCrLf & "}" & vbCrLf &
         "{Entity ""pak40"" 0x8130" & vbCrLf & vbTab & "{Chassis}" & vbCrLf & vbTab & "{Player 1}" & vbCrLf & vbTab & "{MID 50}" & vbCrLf & "}" & vbCrLf &
         "{Entity ""sdkfz7_1"" 0x8132" & vbCrLf & vbTab & "{Chassis}" & vbCrLf & vbTab & "{Player 1}" & vbCrLf & vbTab & "{MID 51}" & vbCrLf & "}" & vbCrLf &
@@ -49,6 +49,19 @@ Public Class SaveTests
         Dim mission As Mission = ReadSave(Survivors, progress)
 
         Assert.Equal(expected, mission.productionreserve)
+    End Sub
+
+    <Fact>
+    Public Sub FuelWrittenWithADecimalCommaIsReadInTheMachinesCulture()
+        Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("de-DE")
+        Try
+            Dim mission As Mission = ReadSave(Survivors.Replace("12.3", "12,3"), "{GameProgress 2 1}")
+
+            Assert.Equal(13.0F, mission.getEntityManager().getEntity(0).FuelBag)
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = culture
+        End Try
     End Sub
 
     ''' <summary>
