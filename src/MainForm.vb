@@ -180,7 +180,7 @@ Partial Class MainForm
             ' default, so the first save that appears triggers a mission.
             _lastWrite = File.GetLastWriteTime(_savefolder & "\mission.scn")
             Dim _lastWriteMI As DateTime = File.GetLastWriteTime(_missionfolder & "\0.mi")
-            If _lastWrite.ToLongTimeString >= _lastWriteMI.ToLongTimeString Then
+            If _lastWrite >= _lastWriteMI Then
                 MessageBox.Show("The Campaign continue from the last Battle!")
             End If
         End If
@@ -322,8 +322,8 @@ Partial Class MainForm
         tiposquadre.Add(_brigata2)
         tiposquadre.TrimToSize()
 
-        ' In random mode each army type and each support is a separate coin flip, and no check
-        ' requires an army type. A side therefore gets no army type with chance 1 in 16.
+        ' In random mode each army type and each support is a separate coin flip. A side whose
+        ' four army flips all fail gets one army type drawn, as manual selection requires one.
         If _gruppo_tattico_casuale Then
 
             Dim i As Integer = rand.Next(2)
@@ -338,6 +338,7 @@ Partial Class MainForm
                     tiposquadre(ii) = False
                 End If
             Next
+            If Not (tiposquadre(0) Or tiposquadre(1) Or tiposquadre(2) Or tiposquadre(3)) Then tiposquadre(rand.Next(4)) = True
 
             If i = 1 Then
                 tiposquadre(4) = True
@@ -363,6 +364,7 @@ Partial Class MainForm
                     tiposquadre(ii) = False
                 End If
             Next
+            If Not (tiposquadre(6) Or tiposquadre(7) Or tiposquadre(8) Or tiposquadre(9)) Then tiposquadre(6 + rand.Next(4)) = True
 
             If i2 = 1 Then
                 tiposquadre(10) = True
@@ -943,8 +945,10 @@ Partial Class MainForm
                     stringaTerrain &= "Western Front" & vbCrLf
                 ElseIf _mapmanager._maps.Item(i).region = 2 Then
                     stringaTerrain &= "East Front" & vbCrLf
-                Else
+                ElseIf _mapmanager._maps.Item(i).region = 3 Then
                     stringaTerrain &= "North Africa" & vbCrLf
+                Else
+                    stringaTerrain &= "Berlin" & vbCrLf
                 End If
 
                 stringaTerrain &= vbCrLf & "SEASON" & vbCrLf

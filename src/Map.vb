@@ -60,6 +60,7 @@ Friend Class Map
         If Not File.Exists(_outputfolder & "\map") Then FileHandlerPak.ExtractFile(_fowfolder & _sourcefilename1, _mapfilename, _outputfolder & "\map")
 
         'terrain
+        If File.Exists(_outputfolder & "\map.grs") Then File.Delete(_outputfolder & "\map.grs")
         FileHandlerPak.ExtractFile(_fowfolder & _sourcefilename2, _mapfilename & ".grs", _outputfolder & "\map.grs")
         If Not File.Exists(_outputfolder & "\map.grs") Then FileHandlerPak.ExtractFile(_fowfolder & _sourcefilename1, _mapfilename & ".grs", _outputfolder & "\map.grs")
 

@@ -98,13 +98,11 @@ Friend Class MapManager
                     End If
                 Next
 
-                ' With fewer than four exact matches every map of the season is added, so exact
-                ' matches appear twice and are twice as likely. Each added map has its Region
-                ' overwritten with the requested one, which lasts beyond this call.
+                ' With fewer than four exact matches the maps of the season from other regions are
+                ' added too. Each keeps its own Region.
                 If possibles.Count < 4 Then
                     For Each amap As Map In _maps
-                        If amap.Season = _season Then
-                            amap.Region = _region
+                        If amap.Season = _season AndAlso amap.Region <> _region Then
                             possibles.Add(amap)
                         End If
                     Next

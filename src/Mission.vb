@@ -115,7 +115,7 @@ Class Mission
 #Region "add"
     ''' <summary>
     ''' Adds the next player on its start edge. It may then move the player to the opposite edge and
-    ''' set its tactics from the types of the two edge zones. Tactics stay as Player sets them when
+    ''' set its tactics from the types of the two edge zones, when both have one. Tactics stay as Player sets them when
     ''' no branch assigns one.
     ''' </summary>
     Public Function AddPlayer(ByVal Number As Integer, ByVal Nation As Integer) As Player
@@ -134,7 +134,7 @@ Class Mission
 
         z0 = _map.getZone(edge)
         z1 = _map.getZone(_map.rollover(edge + 2))
-        If z0 Is Nothing And z1 Is Nothing Then
+        If z0 Is Nothing Or z1 Is Nothing Then
 
         Else
             ' If the own edge zone is type 1, the player moves to the opposite edge, and defends
@@ -497,7 +497,7 @@ Class Mission
                                     Exit For
                                 End If
                             Next
-                            vto = entity2.Parent.Type
+                            vto = If(entity2.Parent, entity2).Type
                         Else
                             vto = veicoloart.type
                         End If
@@ -973,7 +973,7 @@ Class Mission
 
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "1.trigger" & Chr(34))
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{mode off}")
-            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{name " & Chr(34) & "obj" & x.ToString & "_capt" & Chr(34) & "}")
+            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{name " & Chr(34) & "Objectives/obj" & x.ToString & "_capt" & Chr(34) & "}")
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
@@ -1080,7 +1080,7 @@ Class Mission
 
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "1.trigger" & Chr(34))
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{mode off}")
-                FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{name " & Chr(34) & "objAI" & y.ToString & "_capt" & Chr(34) & "}")
+                FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{name " & Chr(34) & "Objectives/objAI" & y.ToString & "_capt" & Chr(34) & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
