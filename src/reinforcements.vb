@@ -9,10 +9,10 @@ Sub New(ByVal mission As Mission)
 	
     ' The Me.InitializeComponent call is required for Windows Forms designer support.
     Me.InitializeComponent()
-	' restanti and squadre refer to the entity manager's own lists, not copies. Entities removed
-	' in ReinforcementsFormClosed therefore also disappear from restanti.
+	' restanti refers to the entity manager's own list, not a copy. Entities removed in
+	' ReinforcementsFormClosed therefore also disappear from restanti.
 	restanti = Me._mission._entitymanager._entities
-	squadre = Me._mission._entitymanager._squadmanager._squads
+	Dim allsquads As ArrayList = Me._mission._entitymanager._squadmanager._squads
 
     '
     ' Add any constructor code after InitializeComponent call
@@ -24,11 +24,12 @@ Sub New(ByVal mission As Mission)
 	Dim myparent As String
 	Dim mytype As String
 	squads.Items.Clear()
-    For k = 0 To (squadre.Count) - 1
-        ' Only player 0's squads are listed. SquadsSelectedIndexChanged uses the list position as
-        ' a direct index into squadre.
-        If squadre(k).player.index = 0 Then
-			squads.Items.Add(squadre(k)._name)
+    For k = 0 To (allsquads.Count) - 1
+        ' Only player 0's squads are listed, and squadre holds them in the same order, so
+        ' SquadsSelectedIndexChanged uses the list position as a direct index into squadre.
+        If allsquads(k).player.index = 0 Then
+			squads.Items.Add(allsquads(k)._name)
+			squadre.Add(allsquads(k))
 		End If
 	Next
 	obbiettivi.Items.Clear()
@@ -296,8 +297,8 @@ Sub New(ByVal mission As Mission)
 			p = Rinforzi.Nodes.IndexOfKey(sort)
 			' The parent's category node and parent node must already exist, so a parent has to
 			' appear earlier in the list than its crew. Otherwise Err=4 is shown.
-			q = Rinforzi.Nodes(p).Nodes.IndexOfKey(restanti(k).parent.mid)
-			If Rinforzi.Nodes(p).Nodes.ContainsKey(restanti(k).parent.mid) Then
+			If p > -1 Then q = Rinforzi.Nodes(p).Nodes.IndexOfKey(restanti(k).parent.mid)
+			If p > -1 AndAlso Rinforzi.Nodes(p).Nodes.ContainsKey(restanti(k).parent.mid) Then
 				Dim fanteria As New TreeNode(unitMid)
 				fanteria.Text = name + " [" + unitMid + "-" + restanti(k).cost.ToString + "]"
 				fanteria.Name = unitMid
@@ -513,9 +514,9 @@ Sub SuperstitiAfterCheck(sender As Object, e As System.Windows.Forms.TreeViewEve
 ' click's action, so a refused node is unticked with the handler detached.
 If e.Action <> TreeViewAction.Unknown Then
 
-	If e.Node.GetNodeCount(True) > 0 Then
-		' Only level-1 nodes that have children move production. Category nodes and childless
-		' platforms change no totals.
+	If e.Node.GetNodeCount(True) > 0 OrElse restanti.Item(e.Node.Name - 1).cost > 0 Then
+		' Only level-1 nodes that have children or a cost move production. Category nodes,
+		' crew and free infantry change no totals.
 		If e.Node.Level = 1 Then
 
 			Dim k As Integer
@@ -552,7 +553,7 @@ End Sub
 Sub RinforziAfterCheck(sender As Object, e As System.Windows.Forms.TreeViewEventArgs)
 	If e.Action <> TreeViewAction.Unknown Then
 
-    If e.Node.GetNodeCount(True) > 0 Then
+    If e.Node.GetNodeCount(True) > 0 OrElse restanti.Item(e.Node.Name - 1).cost > 0 Then
         If e.Node.Level = 1 Then
 
             Dim k As Integer

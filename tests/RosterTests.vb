@@ -97,12 +97,34 @@ Public Class RosterTests
         Assert.Equal(50, reserveAfter)
     End Sub
 
+    <Fact>
+    Public Sub DroppingASurvivorWhoseCrewDiedRefundsHalfItsPrice()
+        Dim steps As New List(Of Integer)
+        Stage.Create()
+        Dim save As String = Path.Combine("save", "mission.scn")
+        File.WriteAllText(save, File.ReadAllText(save).Replace("{MID 6}", "{Dead}{MID 6}"))
+        File.SetLastWriteTime(save, Date.Today.AddHours(1))
+
+        ContinueStagedCampaign(Sub(roster)
+                                   Dim gun As TreeNode = Stage.Find(Of TreeView)(roster, "Superstiti").Nodes("Artillery").Nodes("4")
+                                   steps.Add(gun.GetNodeCount(True))
+                                   Click(roster, gun)
+                                   steps.Add(roster._mission.productionreserve)
+                               End Sub).Close()
+
+        Assert.Equal(New Integer() {0, 218}, steps.ToArray())
+    End Sub
+
     ''' <summary>
     ''' Starts the program on the stand-in, lets the game write a new save, and runs the action in
     ''' the Roster dialog the program then shows, closing it afterwards.
     ''' </summary>
     Private Function ContinueCampaign(ByVal onRoster As Action(Of reinforcements), ByVal ParamArray settings() As String) As MainForm
         Stage.Create(settings)
+        Return ContinueStagedCampaign(onRoster)
+    End Function
+
+    Private Function ContinueStagedCampaign(ByVal onRoster As Action(Of reinforcements)) As MainForm
         Dim form As MainForm = Stage.OpenMainForm()
         File.SetLastWriteTime(Path.Combine("save", "mission.scn"), Date.Now)
         Stage.WhenOpened(Function(open) TypeOf open Is reinforcements, Sub(open) onRoster(CType(open, reinforcements)), Sub() form.timer1_Tick(Nothing, Nothing))
