@@ -25,6 +25,7 @@ Class FileHandlerPak
   Dim zipfile As New java.util.zip.ZipFile(fowfolder & filename)
   entries = zipfile.entries()
 
+  Try
   Do While entries.hasMoreElements()
    Dim ent As java.util.zip.ZipEntry
    ent = CType(entries.nextElement(), java.util.zip.ZipEntry)
@@ -41,8 +42,9 @@ Class FileHandlerPak
     mapmanager.AddMap(newmap)
    End If
   Loop
-
-  zipfile.close()
+  Finally
+   zipfile.close()
+  End Try
 
  End Sub
 
@@ -61,6 +63,7 @@ Class FileHandlerPak
   Dim zipfile As New java.util.zip.ZipFile(filename)
   entries = zipfile.entries()
 
+  Try
   Do While entries.hasMoreElements()
    Dim ent As java.util.zip.ZipEntry
    ent = CType(entries.nextElement(), java.util.zip.ZipEntry)
@@ -84,9 +87,10 @@ Class FileHandlerPak
   ExtractFile(zipfile, selectedfile & ".net", outputfolder & "\map.net")
   ExtractFile(zipfile, selectedfile & ".ply", outputfolder & "\map.ply")
 
-  zipfile.close()
-
   Return selectedfile
+  Finally
+   zipfile.close()
+  End Try
 
  End Function
 
@@ -95,7 +99,11 @@ Class FileHandlerPak
   ByVal destination As String)
 
   Dim file As java.util.zip.ZipFile = New java.util.zip.ZipFile(filename)
-  ExtractFile(file, source, destination)
+  Try
+   ExtractFile(file, source, destination)
+  Finally
+   file.close()
+  End Try
 
  End Sub
 
