@@ -115,8 +115,8 @@ Class Mission
 #Region "add"
     ''' <summary>
     ''' Adds the next player on its start edge. It may then move the player to the opposite edge and
-    ''' set its tactics from the types of the two edge zones, when both have one. Tactics stay as Player sets them when
-    ''' no branch assigns one.
+    ''' set its tactics from the types of the two edge zones, when both have one. Tactics stay as
+    ''' Player sets them when no branch assigns one.
     ''' </summary>
     Public Function AddPlayer(ByVal Number As Integer, ByVal Nation As Integer) As Player
         Dim edge As Integer

@@ -297,8 +297,8 @@ Sub New(ByVal mission As Mission)
 			p = Rinforzi.Nodes.IndexOfKey(sort)
 			' The parent's category node and parent node must already exist, so a parent has to
 			' appear earlier in the list than its crew. Otherwise Err=4 is shown.
-			If p > -1 Then q = Rinforzi.Nodes(p).Nodes.IndexOfKey(restanti(k).parent.mid)
 			If p > -1 AndAlso Rinforzi.Nodes(p).Nodes.ContainsKey(restanti(k).parent.mid) Then
+				q = Rinforzi.Nodes(p).Nodes.IndexOfKey(restanti(k).parent.mid)
 				Dim fanteria As New TreeNode(unitMid)
 				fanteria.Text = name + " [" + unitMid + "-" + restanti(k).cost.ToString + "]"
 				fanteria.Name = unitMid

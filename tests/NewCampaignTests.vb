@@ -48,7 +48,7 @@ Public Class NewCampaignTests
     <Fact>
     Public Sub ATerrainLeftByTheLastMissionIsReplacedFromTheFirstArchive()
         Stage.Create()
-        File.WriteAllText("Maps.xml", File.ReadAllText("Maps.xml").Replace("<sourcefilename2>\resource\map.pak", "<sourcefilename2>\resource\patch.pak"))
+        Stage.Edit("Maps.xml", "<sourcefilename2>\resource\map.pak", "<sourcefilename2>\resource\patch.pak")
         WorkFolder.WriteZip(Path.Combine("game", "resource", "patch.pak"))
         File.WriteAllText(Path.Combine("mission", "map.grs"), "the last map's terrain")
         Dim form As MainForm = Stage.OpenMainForm()
@@ -62,7 +62,7 @@ Public Class NewCampaignTests
     <Fact>
     Public Sub AMapWithZonesOnTwoEdgesOnlyLeavesTheTacticsDrawn()
         Stage.Create()
-        File.WriteAllText("Maps.xml", File.ReadAllText("Maps.xml").Replace("<zone>2000 -2000 2800 2000</zone>", "").Replace("<zone>-2000 2000 2000 2800</zone>", ""))
+        Stage.Edit("Maps.xml", "<zone>2000 -2000 2800 2000</zone>", "", "<zone>-2000 2000 2000 2800</zone>", "")
         Dim form As MainForm = Stage.OpenMainForm()
         Stage.Find(Of ComboBox)(form, "mappe").SelectedItem = "kharkov"
         Stage.Find(Of CheckBox)(form, "bloccamappa").Checked = True
@@ -76,7 +76,7 @@ Public Class NewCampaignTests
     <Fact>
     Public Sub AGunWhoseTowIsNotAvailableGoesAlone()
         Stage.Create()
-        File.WriteAllText("Vehicles.xml", File.ReadAllText("Vehicles.xml").Replace("<track>sdkfz7_1</track>", "<track></track>"))
+        Stage.Edit("Vehicles.xml", "<track>sdkfz7_1</track>", "<track></track>")
         Dim form As MainForm = Stage.OpenMainForm()
 
         Stage.Find(Of Button)(form, "btnNewMission").PerformClick()

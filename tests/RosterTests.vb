@@ -102,7 +102,7 @@ Public Class RosterTests
         Dim steps As New List(Of Integer)
         Stage.Create()
         Dim save As String = Path.Combine("save", "mission.scn")
-        File.WriteAllText(save, File.ReadAllText(save).Replace("{MID 6}", "{Dead}{MID 6}"))
+        Stage.Edit(save, "{MID 6}", "{Dead}{MID 6}")
         File.SetLastWriteTime(save, Date.Today.AddHours(1))
 
         ContinueStagedCampaign(Sub(roster)

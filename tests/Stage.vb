@@ -11,22 +11,29 @@ Module Stage
     ''' </summary>
     Public Sub Create(ByVal ParamArray settings() As String)
         WorkFolder.Create()
-        For Each name As String In New String() {"Vehicles.xml", "Squads.xml", "Maps.xml", "alarm.wav"}
+        For Each name As String In New String() {"Vehicles.xml", "Squads.xml", "Maps.xml", "Settings.xml", "alarm.wav"}
             File.Copy(Path.Combine(BaseFolder, name), name)
         Next
         CopyFolder(Path.Combine(BaseFolder, "maps"), "maps")
         For Each name As String In New String() {"game", "mission", "save"}
             CopyFolder(Path.Combine(StubsFolder, name), name)
         Next
-        Dim text As String = File.ReadAllText(Path.Combine(BaseFolder, "Settings.xml"))
-        text = text.Replace("../../../../stubs", ".")
-        For i As Integer = 0 To settings.Length - 1 Step 2
-            text = text.Replace(settings(i), settings(i + 1))
-        Next
-        File.WriteAllText("Settings.xml", text)
+        Edit("Settings.xml", "../../../../stubs", ".")
+        Edit("Settings.xml", settings)
         ' The save is older than the mission, as after a mission the game has not played yet.
         File.SetLastWriteTime(Path.Combine("save", "mission.scn"), Date.Today.AddHours(1))
         File.SetLastWriteTime(Path.Combine("mission", "0.mi"), Date.Today.AddHours(2))
+    End Sub
+
+    ''' <summary>
+    ''' Each pair of texts replaces the first with the second in the file.
+    ''' </summary>
+    Public Sub Edit(ByVal filename As String, ByVal ParamArray replacements() As String)
+        Dim text As String = File.ReadAllText(filename)
+        For i As Integer = 0 To replacements.Length - 1 Step 2
+            text = text.Replace(replacements(i), replacements(i + 1))
+        Next
+        File.WriteAllText(filename, text)
     End Sub
 
     ''' <summary>
