@@ -19,7 +19,6 @@ Class Save : Inherits FileHandler
         'added a bonus if the game is very at the bigining
         Dim justcreated As Boolean
         Dim tmpproductionreserve As Integer = MainForm._productionreserve
-        Dim tmpumanobj As Integer = MainForm.umanobj
         ' The game file sits beside the mission file, so saves\a\mission.scn gives
         ' saves\a\game.scn. A path without mission.scn makes Substring throw.
         Dim gamesavefile As String = savefile.Substring(0, savefile.IndexOf("mission.scn")) & "game.scn"
@@ -44,7 +43,7 @@ Class Save : Inherits FileHandler
                         linetext = objReader.ReadLine
                     End While
                     If justcreated = True Then
-                        tmpproductionreserve += (10 * tmpumanobj)
+                        tmpproductionreserve += (10 * MainForm.umanobj)
                     End If
                     ' The mission's reserve is set only when the progress line matched; otherwise
                     ' it keeps its current value.
@@ -60,19 +59,18 @@ Class Save : Inherits FileHandler
         Dim text, match As String
         Dim brace As Brace
         Dim com As String
-        Dim entityis As Boolean
-        Dim entityclass As Integer
-        Dim fillblank As String
+        Dim ishuman As Boolean
+        Dim chassis As String
         Dim fb, tb As FileHandler
         For i = 0 To _filearray.Count - 1
             text = _filearray.Item(i).ToString
-            entityis = False
+            ishuman = False
             match = "{Entity "
             ' A line with {Entity is a vehicle. Only when that is absent is {Human tried, and
-            ' entityis then marks the result as a human.
+            ' ishuman then marks the result as a human.
             start = text.IndexOf(match)
             If start = -1 Then
-                entityis = True
+                ishuman = True
                 match = "{Human "
                 start = text.IndexOf(match)
             End If
@@ -82,11 +80,11 @@ Class Save : Inherits FileHandler
                 If com.IndexOf("{Player 1}") > -1 Then
                     fb = New FileHandler(Nothing)
                     fb.FileArray.Add(com)
-                    fillblank = fb.findSection("Chassis")
-                    If fillblank Is Nothing Then fillblank = ""
+                    chassis = fb.findSection("Chassis")
+                    If chassis Is Nothing Then chassis = ""
                     ' Dead units, broken chassis and chassis sections mentioning wheel are not
                     ' read.
-                    If com.IndexOf("{Dead}") = -1 AndAlso fillblank.IndexOf("{Broken}") = -1 AndAlso fillblank.IndexOf("wheel") = -1 Then
+                    If com.IndexOf("{Dead}") = -1 AndAlso chassis.IndexOf("{Broken}") = -1 AndAlso chassis.IndexOf("wheel") = -1 Then
                         'checks entities already destroyed
                         Try
                             ' From here on, any parse failure drops only this entity through the
@@ -101,19 +99,19 @@ Class Save : Inherits FileHandler
                             Dim te As String = com.Substring(m1 + 1, m2 - (m1 + 1))
 
                             Dim captures As String = fb.findSection("CapturedByUser")
-                            Dim enm As New Entity(entityis, te, hex, _mission.getFirstPlayer, mid, 0, Nothing)
+                            Dim enm As New Entity(ishuman, te, hex, _mission.getFirstPlayer, mid, 0, Nothing)
                             If Not captures Is Nothing Then
                                 ' A captured unit is created for the AI player, so its type is
                                 ' looked up in the AI player's VehicleTypes. A vehicle is handed
                                 ' back to the first player once its type is found; a human stays
                                 ' with the AI player.
-                                enm = New Entity(entityis, te, hex, _mission.getAIPlayer, mid, 0, Nothing)
+                                enm = New Entity(ishuman, te, hex, _mission.getAIPlayer, mid, 0, Nothing)
                             End If
-                            If entityis Then
+                            If ishuman Then
                                 'humans
                                 enm.Category = -1
                             Else
-                                Dim found2 As Boolean = True
+                                Dim unknowntype As Boolean = True
                                 'vehicles
                                 For v As Integer = 0 To enm.player.VehicleTypes.Count - 1
                                     If te = enm.player.VehicleTypes.Item(v).type Then
@@ -124,13 +122,13 @@ Class Save : Inherits FileHandler
                                         If Not captures Is Nothing Then
                                             enm.player = _mission.getFirstPlayer()
                                         End If
-                                        found2 = False
+                                        unknowntype = False
                                         Exit For
                                     End If
                                 Next
                                 ' A vehicle whose type is not in the player's list is skipped and
                                 ' never added.
-                                If found2 Then GoTo NxtFor
+                                If unknowntype Then GoTo NxtFor
                             End If
 
                             Dim findfuel As String = fb.findSection("FuelBag")
@@ -140,7 +138,7 @@ Class Save : Inherits FileHandler
                                 Dim t As String = tb.FindData("Remain")
                                 If Not t Is Nothing Then
                                     ' Remaining fuel is rounded up, so 12.3 becomes 13.
-                                    enm.FuelBag = Math.Ceiling(Convert.ToSingle(StringToFloat(t)))
+                                    enm.FuelBag = Math.Ceiling(StringToFloat(t))
                                 End If
                             End If
 
@@ -174,9 +172,9 @@ Class Save : Inherits FileHandler
                                 ' The skeleton is split into lines for FindSectionSet. An entity
                                 ' that has a Skeleton but no body bone gets an empty string, not
                                 ' Nothing.
-                                Dim abba As String() = skeleton.Split(New String() {System.Environment.NewLine}, StringSplitOptions.None)
-                                For j As Integer = 0 To abba.Length - 1
-                                    tfb.FileArray.Add(abba.GetValue(j))
+                                Dim skeletonlines As String() = skeleton.Split(New String() {System.Environment.NewLine}, StringSplitOptions.None)
+                                For j As Integer = 0 To skeletonlines.Length - 1
+                                    tfb.FileArray.Add(skeletonlines(j))
                                 Next
                                 Dim bone As String = tfb.FindSectionSet("BoneSave " & Chr(34) & "basis body detail", vbCrLf & vbTab & vbTab & vbTab)
                                 If Not bone Is Nothing Then
@@ -272,7 +270,7 @@ NxtFor:
         Dim i, start As Integer
         Dim text, match As String
         Dim brace As Brace
-        Dim nam, braceStringSet, tmp, nam2 As String
+        Dim name, actors, squadblock As String
         Dim fb As FileHandler
         Dim id As Integer
         For i = 0 To _filearray.Count - 1
@@ -283,36 +281,35 @@ NxtFor:
             ' writes.
             If text.EndsWith(match) Then
                 brace = New Brace(i, start, True)
-                nam2 = getBraceText(brace)
+                squadblock = getBraceText(brace)
 
                 fb = New FileHandler(Nothing)
-                fb.FileArray.Add(nam2)
-                nam = fb.FindData("Name")
+                fb.FileArray.Add(squadblock)
+                name = fb.FindData("Name")
                 ' Strips the surrounding quotes, so "Riflemen" becomes Riflemen.
-                nam = nam.Substring(1, nam.Length - 2)
+                name = name.Substring(1, name.Length - 2)
                 id = Convert.ToInt32(fb.FindData("Id"))
-                braceStringSet = fb.FindData("Actors")
-                If Not braceStringSet Is Nothing Then
-                    Dim cmd As Integer = Convert.ToInt32(fb.FindData("Commander"))
-                    Dim im As SquadManager = _mission.getSquadManager
+                actors = fb.FindData("Actors")
+                If Not actors Is Nothing Then
+                    Dim commandermid As Integer = Convert.ToInt32(fb.FindData("Commander"))
+                    Dim squadmanager As SquadManager = _mission.getSquadManager
                     ' The squad gets a fresh id from the manager counter, and that id is also its
                     ' name. The counter advances even if the squad ends up empty.
-                    Dim squad As New Squad(im.ID.ToString, im.ID, _mission.getFirstPlayer)
-                    im.prossimo()
-                    Dim array As String() = braceStringSet.Split(Chr(32))
+                    Dim squad As New Squad(squadmanager.ID.ToString, squadmanager.ID, _mission.getFirstPlayer)
+                    squadmanager.prossimo()
+                    Dim array As String() = actors.Split(Chr(32))
                     Dim si, pi As Integer
                     For si = 0 To array.Length - 1
-                        tmp = array.GetValue(si).ToString
-                        pi = Convert.ToInt32(tmp)
+                        pi = Convert.ToInt32(array(si))
                         Dim mem As Entity = _mission.getEntityManager.findEntity(pi)
                         If Not mem Is Nothing Then
                             squad.AddMember(mem)
-                            If mem.MID = cmd Then squad.Commander = squad.getCount - 1
+                            If mem.MID = commandermid Then squad.Commander = squad.getCount - 1
                         End If
                     Next
                     ' Squads whose actors were all left out are not added.
                     If squad.getCount > 0 Then
-                        im.AddSquad(squad, _mission.getFirstPlayer)
+                        squadmanager.AddSquad(squad, _mission.getFirstPlayer)
                     End If
                 End If
             End If
