@@ -270,7 +270,7 @@ Partial Class MainForm
         mission.FogOfWar = _fogofwar
         ' AI_attivata comes from CheckBox1, whose value is read only at load and on the button
         ' click.
-        mission.AI__attivata = AI_attivata
+        mission.AI_attivata = AI_attivata
 
         mission.Companymin = _companymin
         mission.Companymax = _companymax

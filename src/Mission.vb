@@ -37,7 +37,7 @@ Class Mission
 
     Private _fogofwar As Boolean = True
     Private _localizedBriefingFilename As String = Nothing
-    Private AI_attivata As Boolean = True
+    Private _ai_attivata As Boolean = True
     Public truppe0 As New ArrayList
     Public unita0 As New ArrayList
     Private truppe1 As New ArrayList
@@ -577,7 +577,7 @@ Class Mission
         Dim cnt As Integer
         Dim points As PointF
         Dim origin As PointF
-        Dim bonta2 As Integer
+        Dim enemyplayer As Integer
         Dim countplayer As Integer
         Dim countai As Integer
 
@@ -652,7 +652,7 @@ Class Mission
             FileArray.Add(Chr(9) & "{Entity" & Chr(32) & Chr(34) & "pointer" & Chr(34) & Chr(32) & "0x" & String.Format("{0:x4}", item))
 
             p1 = _objectives(x)
-            FileArray.Add(Chr(9) & Chr(9) & "{position " & Local.FloatToString(p1.X).ToString & " " & Local.FloatToString(p1.Y).ToString & "}")
+            FileArray.Add(Chr(9) & Chr(9) & "{position " & Local.FloatToString(p1.X) & " " & Local.FloatToString(p1.Y) & "}")
             FileArray.Add(Chr(9) & "}")
             FileArray.Add(Chr(9) & "{Tags " & Chr(34) & "pointer" & Chr(34) & Chr(32) & Chr(34) & "pointer" & x.ToString & Chr(34) & Chr(32) & "0x" & String.Format("{0:x4}", item) & "}")
         Next
@@ -687,7 +687,7 @@ Class Mission
             FileArray.Add(Chr(9) & Chr(9) & "{Properties")
             ' Only player number 1's entities get user control, and aircraft never do. Clearing
             ' AI_attivata writes no control line at all.
-            If (entity.player.Number = 1 AndAlso AI_attivata = True AndAlso entity.Category <> 8) Then
+            If (entity.player.Number = 1 AndAlso _ai_attivata = True AndAlso entity.Category <> 8) Then
 
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & "{control user}")
 
@@ -710,10 +710,10 @@ Class Mission
 
 #End Region
 
-        Dim seo As String
-        seo = getWeather()
+        Dim weather As String
+        weather = getWeather()
 
-        FileArray.Add(Chr(9) & "{Environment " & Chr(34) & seo & Chr(34) & "}")
+        FileArray.Add(Chr(9) & "{Environment " & Chr(34) & weather & Chr(34) & "}")
 
 
 #Region "tasks and triggers"
@@ -726,7 +726,7 @@ Class Mission
 
             FileArray.Add(Chr(9) & Chr(9) & "{zone " & Chr(34) & "circle" & Chr(34))
             obj3 = _objectives(x)
-            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & "{position " & Local.FloatToString(obj3.X).ToString & " " & Local.FloatToString(obj3.Y).ToString & " " & Local.FloatToString(obj3.Z).ToString & "}")
+            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & "{position " & Local.FloatToString(obj3.X) & " " & Local.FloatToString(obj3.Y) & " " & Local.FloatToString(obj3.Z) & "}")
 
 
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & "{Name " & Chr(34) & "obj" & x.ToString & Chr(34) & "}")
@@ -832,29 +832,29 @@ Class Mission
         ' first-seen order. The term loop below walks it in the same order, so term numbers match
         ' the expression.
         scelti.Clear()
-        Dim s1 As String
-        Dim w As Integer
+        Dim defeatexpression As String
+        Dim defeatterm As Integer
         ' Term 1 is player 1's living humans, and terms 2 onward are the failed state of each task
         ' that player 1 is ordered toward. With targets 0 and 2 the expression is "!1 | (2 & 3)":
         ' defeat when player 1 has no living humans or all those tasks failed. The Remove strips
         ' the trailing " & ", so wpenemy must hold at least one pair.
-        s1 = "!1 | ("
-        w = 2
+        defeatexpression = "!1 | ("
+        defeatterm = 2
         ' wpenemy holds pairs: even entries are the waypoint number and odd entries the objective
         ' index.
         For cnt = 0 To wpenemy.Count - 1 Step 2
 
             If scelti.Contains(wpenemy.Item(cnt + 1)) = False Then
-                s1 = s1 & w.ToString & " & "
+                defeatexpression = defeatexpression & defeatterm.ToString & " & "
 
-                w = w + 1
+                defeatterm = defeatterm + 1
                 scelti.Add(wpenemy.Item(cnt + 1))
             End If
         Next
-        s1 = s1.Remove(s1.Length - 3, 3)
-        s1 = s1 & ")"
+        defeatexpression = defeatexpression.Remove(defeatexpression.Length - 3, 3)
+        defeatexpression = defeatexpression & ")"
 
-        FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{expression " & Chr(34) & s1 & Chr(34) & "}")
+        FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{expression " & Chr(34) & defeatexpression & Chr(34) & "}")
 
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{terms")
 
@@ -866,14 +866,14 @@ Class Mission
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
 
-        w = 2
+        defeatterm = 2
         For cnt = 0 To scelti.Count - 1
 
-            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & w.ToString & ".task" & Chr(34))
+            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & defeatterm.ToString & ".task" & Chr(34))
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{name " & Chr(34) & "t" & scelti.Item(cnt).ToString & Chr(34) & "}")
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{state failed}")
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
-            w = w + 1
+            defeatterm = defeatterm + 1
         Next
 
 
@@ -1107,17 +1107,17 @@ Class Mission
             End If
         Next
 
-        ' One trigger is written per category 8 aircraft. bonta2 is the player number it attacks:
-        ' aircraft of player index 0 attack player "2", the others attack "1". Only the first
-        ' aircraft of each side adds a message.
+        ' One trigger is written per category 8 aircraft. enemyplayer is the player number it
+        ' attacks: aircraft of player index 0 attack player "2", the others attack "1". Only the
+        ' first aircraft of each side adds a message.
         For cnt = 0 To _entitymanager._entities.Count - 1
             If _entitymanager._entities.Item(cnt).Category = 8 Then
 
                 If (_entitymanager._entities.Item(cnt).Player.Index = 0) Then
-                    bonta2 = 2
+                    enemyplayer = 2
                     countplayer = countplayer + 1
                 Else
-                    bonta2 = 1
+                    enemyplayer = 1
                     countai = countai + 1
                 End If
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "aereo_" & _entitymanager._entities.Item(cnt).MID.ToString & Chr(34))
@@ -1130,7 +1130,7 @@ Class Mission
                 ' Random.Next excludes the upper bound, so the delay is 30 to 90.
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{time " & _map.rand.Next(30, 91).ToString & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
-                If bonta2 = 1 And countai = 1 Then
+                If enemyplayer = 1 And countai = 1 Then
                     If _messaggi = True Then
                         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "scenario" & Chr(34))
                         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{message")
@@ -1140,7 +1140,7 @@ Class Mission
                         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
                         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
                     End If
-                ElseIf bonta2 = 2 And countplayer = 1 Then
+                ElseIf enemyplayer = 2 And countplayer = 1 Then
                     If _messaggi = True Then
                         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "scenario" & Chr(34))
                         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{message")
@@ -1179,7 +1179,7 @@ Class Mission
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{mids " & _entitymanager._entities.Item(cnt).MID.ToString & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{enemies")
-                FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{player " & Chr(34) & bonta2.ToString & Chr(34) & "}")
+                FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{player " & Chr(34) & enemyplayer.ToString & Chr(34) & "}")
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
                 ' Attack count is 3 to 5.
                 FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{count " & _map.rand.Next(3, 6).ToString & "}")
@@ -1193,21 +1193,21 @@ Class Mission
 
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "VICTORIA" & Chr(34))
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{condition")
-        Dim s As String
-        Dim s2 As Integer
+        Dim victoryexpression As String
+        Dim victoryterm As Integer
         ' Terms 2 to Count+1 name tasks t0 onward. With three objectives the expression is "!1 |
         ' (2 & 3 & 4)": victory when player 2 has no living humans or all task terms hold.
         ' _objectives must not be empty, or the Remove strips the wrong characters.
-        s = "!1 | ("
-        s2 = 1
+        victoryexpression = "!1 | ("
+        victoryterm = 1
         For cnt = 0 To _objectives.Count - 1
-            s2 = s2 + 1
-            s = s & s2.ToString & " & "
+            victoryterm = victoryterm + 1
+            victoryexpression = victoryexpression & victoryterm.ToString & " & "
 
         Next
-        s = s.Remove(s.Length - 3, 3)
-        s = s & ")"
-        FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{expression " & Chr(34) & s & Chr(34) & "}")
+        victoryexpression = victoryexpression.Remove(victoryexpression.Length - 3, 3)
+        victoryexpression = victoryexpression & ")"
+        FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{expression " & Chr(34) & victoryexpression & Chr(34) & "}")
 
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{terms")
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & "1.entities" & Chr(34))
@@ -1218,10 +1218,10 @@ Class Mission
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
         FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
 
-        s2 = 1
+        victoryterm = 1
         For cnt = 0 To _objectives.Count - 1
-            s2 = s2 + 1
-            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & s2.ToString & ".task" & Chr(34))
+            victoryterm = victoryterm + 1
+            FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & victoryterm.ToString & ".task" & Chr(34))
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{name " & Chr(34) & "t" & cnt.ToString & Chr(34) & "}")
             FileArray.Add(Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "}")
 
@@ -1298,9 +1298,9 @@ Class Mission
             localizedBriefingFile = New FileHandler(_localizedBriefingFilename)
             localizedBriefingFile.FileArray.Add("{tags")
 
-            Dim re1 As String
-            Dim tattica00 As Object
-            Dim tattica01 As Object
+            Dim briefing As String
+            Dim tattica00 As String
+            Dim tattica01 As String
             tattica00 = ""
             tattica01 = ""
 
@@ -1327,7 +1327,7 @@ Class Mission
                 tattica01 = " Assault condition"
             End If
 
-            re1 = ""
+            briefing = ""
 
             Dim trupp0(,) As String
             Dim a, b, c, d, e, f As Integer
@@ -1350,7 +1350,7 @@ Class Mission
                 ' characters into the briefing text. forze.Item(0) and forze.Item(1) need a
                 ' matched level flag for each player, since forze gets an entry only for such a
                 ' player.
-                re1 = nazione.Item(0) & " Forces \r\n " & tattica00 & " \r\n " & forze.Item(0) & ": \r\n "
+                briefing = nazione.Item(0) & " Forces \r\n " & tattica00 & " \r\n " & forze.Item(0) & ": \r\n "
 
                 _ordine_di_batt = nazione.Item(0) & " Forces " & Chr(13) & Chr(10) & Chr(9) & Trim(tattica00) & _
                     Chr(13) & Chr(10) & Trim(forze.Item(0)) & ": " & Chr(13) & Chr(10)
@@ -1377,10 +1377,10 @@ Class Mission
                 Next
                 For b = 0 To a - 1
                     If trupp0(b, 1) < 2 Then
-                        re1 = re1 & trupp0(b, 1) & " Squad " & trupp0(b, 0) & " \r\n "
+                        briefing = briefing & trupp0(b, 1) & " Squad " & trupp0(b, 0) & " \r\n "
                         _ordine_di_batt = _ordine_di_batt & Chr(9) & trupp0(b, 1) & " Squad " & trupp0(b, 0) & Chr(13) & Chr(10)
                     Else
-                        re1 = re1 & trupp0(b, 1) & " Squads " & trupp0(b, 0) & " \r\n "
+                        briefing = briefing & trupp0(b, 1) & " Squads " & trupp0(b, 0) & " \r\n "
                         _ordine_di_batt = _ordine_di_batt & Chr(9) & trupp0(b, 1) & " Squads " & trupp0(b, 0) & Chr(13) & Chr(10)
                     End If
                 Next
@@ -1395,7 +1395,7 @@ Class Mission
                 ' The player 0 header is written here only when no squads wrote it above. With
                 ' both lists empty, no player 0 section appears.
                 If truppe0.Count = 0 Then
-                    re1 = nazione.Item(0) & " Forces \r\n " & tattica00 & " \r\n " & forze.Item(0) & ": \r\n "
+                    briefing = nazione.Item(0) & " Forces \r\n " & tattica00 & " \r\n " & forze.Item(0) & ": \r\n "
                     _ordine_di_batt = nazione.Item(0) & " Forces " & Chr(13) & Chr(10) & Chr(9) & Trim(tattica00) & _
                     Chr(13) & Chr(10) & Trim(forze.Item(0)) & ": " & Chr(13) & Chr(10)
                 End If
@@ -1420,14 +1420,14 @@ Class Mission
                 For b = 0 To a - 1
                     ' The "Soldiers: N" line from AddNewUnits is written without a count or tab.
                     If unit0(b, 0).Contains("Soldiers") Then
-                        re1 = re1 & unit0(b, 0) & " \n\n "
+                        briefing = briefing & unit0(b, 0) & " \n\n "
                         _ordine_di_batt = _ordine_di_batt & unit0(b, 0) & Chr(13) & Chr(10)
                     Else
                         If unit0(b, 1) < 2 Then
-                            re1 = re1 & unit0(b, 1) & " Unit " & unit0(b, 0) & " \r\n "
+                            briefing = briefing & unit0(b, 1) & " Unit " & unit0(b, 0) & " \r\n "
                             _ordine_di_batt = _ordine_di_batt & Chr(9) & unit0(b, 1) & " Unit " & unit0(b, 0) & Chr(13) & Chr(10)
                         Else
-                            re1 = re1 & unit0(b, 1) & " Units " & unit0(b, 0) & " \r\n "
+                            briefing = briefing & unit0(b, 1) & " Units " & unit0(b, 0) & " \r\n "
                             _ordine_di_batt = _ordine_di_batt & Chr(9) & unit0(b, 1) & " Units " & unit0(b, 0) & Chr(13) & Chr(10)
                         End If
                     End If
@@ -1442,7 +1442,7 @@ Class Mission
                 d = 0
                 ' Player 1's section follows player 0's, with a blank line before it in
                 ' _ordine_di_batt.
-                re1 += (nazione.Item(1) & " Forces \r\n " & tattica01 & " \r\n " & forze.Item(1) & ": \r\n ")
+                briefing += (nazione.Item(1) & " Forces \r\n " & tattica01 & " \r\n " & forze.Item(1) & ": \r\n ")
 
                 _ordine_di_batt = _ordine_di_batt & Chr(13) & Chr(10) & nazione.Item(1) & " Forces " & Chr(13) & Chr(10) & Chr(9) & Trim(tattica01) & _
                     Chr(13) & Chr(10) & Trim(forze.Item(1)) & ": " & Chr(13) & Chr(10)
@@ -1468,10 +1468,10 @@ Class Mission
 
                 For e = 0 To d - 1
                     If trupp1(e, 1) < 2 Then
-                        re1 = re1 & trupp1(e, 1) & " Squad " & trupp1(e, 0) & " \r\n "
+                        briefing = briefing & trupp1(e, 1) & " Squad " & trupp1(e, 0) & " \r\n "
                         _ordine_di_batt = _ordine_di_batt & Chr(9) & trupp1(e, 1) & " Squad " & trupp1(e, 0) & Chr(13) & Chr(10)
                     Else
-                        re1 = re1 & trupp1(e, 1) & " Squads " & trupp1(e, 0) & " \r\n "
+                        briefing = briefing & trupp1(e, 1) & " Squads " & trupp1(e, 0) & " \r\n "
                         _ordine_di_batt = _ordine_di_batt & Chr(9) & trupp1(e, 1) & " Squads " & trupp1(e, 0) & Chr(13) & Chr(10)
                     End If
 
@@ -1488,7 +1488,7 @@ Class Mission
                 unit1 = New String(unita1.Count, 1) {}
                 d = 0
                 If truppe1.Count = 0 Then
-                    re1 += (nazione.Item(1) & " Forces \r\n " & tattica01 & " \r\n " & forze.Item(1) & ": \r\n ")
+                    briefing += (nazione.Item(1) & " Forces \r\n " & tattica01 & " \r\n " & forze.Item(1) & ": \r\n ")
                     _ordine_di_batt = _ordine_di_batt & Chr(13) & Chr(10) & nazione.Item(1) & " Forces " & Chr(13) & Chr(10) & Chr(9) & Trim(tattica01) & _
                     Chr(13) & Chr(10) & Trim(forze.Item(1)) & ": " & Chr(13) & Chr(10)
                 End If
@@ -1514,14 +1514,14 @@ Class Mission
 
                 For e = 0 To d - 1
                     If unit1(e, 0).Contains("Soldiers") Then
-                        re1 = re1 & unit1(e, 0) & " \n\n "
+                        briefing = briefing & unit1(e, 0) & " \n\n "
                         _ordine_di_batt = _ordine_di_batt & unit1(e, 0) & Chr(13) & Chr(10)
                     Else
                         If unit1(e, 1) < 2 Then
-                            re1 = re1 & unit1(e, 1) & " Unit " & unit1(e, 0) & " \r\n "
+                            briefing = briefing & unit1(e, 1) & " Unit " & unit1(e, 0) & " \r\n "
                             _ordine_di_batt = _ordine_di_batt & Chr(9) & unit1(e, 1) & " Unit " & unit1(e, 0) & Chr(13) & Chr(10)
                         Else
-                            re1 = re1 & unit1(e, 1) & " Units " & unit1(e, 0) & " \r\n "
+                            briefing = briefing & unit1(e, 1) & " Units " & unit1(e, 0) & " \r\n "
                             _ordine_di_batt = _ordine_di_batt & Chr(9) & unit1(e, 1) & " Units " & unit1(e, 0) & Chr(13) & Chr(10)
                         End If
                     End If
@@ -1529,7 +1529,7 @@ Class Mission
 
             End If
 
-            localizedBriefingFile.FileArray.Add(Chr(9) & "{" & Chr(34) & "briefing" & Chr(34) & Chr(32) & Chr(34) & re1 & Chr(34) & "}")
+            localizedBriefingFile.FileArray.Add(Chr(9) & "{" & Chr(34) & "briefing" & Chr(34) & Chr(32) & Chr(34) & briefing & Chr(34) & "}")
 
 
             localizedBriefingFile.FileArray.Add(Chr(9) & "{" & Chr(34) & "date" & Chr(34) & Chr(32) & Chr(34) & _date.ToLongDateString & Chr(34) & "}")
@@ -1720,7 +1720,7 @@ Class Mission
 
         result = Chr(9) & Chr(9) & Chr(9) & "{" & Chr(34) & Trim(getWaypointOffset(player) + Index) & Chr(34) & Chr(13) & Chr(10)
         p = waypoints(Index)
-        result = result & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{position " & Local.FloatToString(p.X).ToString & " " & Local.FloatToString(p.Y).ToString & " 0}" & Chr(13) & Chr(10)
+        result = result & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{position " & Local.FloatToString(p.X) & " " & Local.FloatToString(p.Y) & " 0}" & Chr(13) & Chr(10)
 
         result = result & Chr(9) & Chr(9) & Chr(9) & Chr(9) & "{radius 50}" & Chr(13) & Chr(10)
         result = result & Chr(9) & Chr(9) & Chr(9) & "}"
@@ -2024,10 +2024,10 @@ Class Mission
     Private Function getWeather() As String
         Dim weather As String
         Dim time As Integer
-        Dim rand2 As Integer
+        Dim draw As Integer
         weather = "day/8a1_new"
         time = _map.rand.Next(6)
-        rand2 = _map.rand.Next(4)
+        draw = _map.rand.Next(4)
 
         If _map.Season = 1 Then
             If time = 0 Then
@@ -2041,46 +2041,46 @@ Class Mission
             End If
         Else
             If time = 0 Then
-                weather = "morning/" & rand2.ToString
+                weather = "morning/" & draw.ToString
             ElseIf time = 1 Then
-                weather = "evening/" & rand2.ToString
+                weather = "evening/" & draw.ToString
             ElseIf time = 2 Then
                 weather = "night/"
                 ' Variants 0 and 2 both give "moon2", so it comes up half the time at night.
-                If rand2 = 0 Then
+                If draw = 0 Then
                     weather = weather & "moon2"
-                ElseIf rand2 = 1 Then
+                ElseIf draw = 1 Then
                     weather = weather & "moon"
-                ElseIf rand2 = 2 Then
+                ElseIf draw = 2 Then
                     weather = weather & "moon2"
-                ElseIf rand2 = 3 Then
+                ElseIf draw = 3 Then
                     weather = weather & "moon_rain"
                 End If
             Else
                 weather = "day/"
-                rand2 = _map.rand.Next(11)
-                If rand2 = 0 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 1 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 2 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 3 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 4 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 5 Then
+                draw = _map.rand.Next(11)
+                If draw = 0 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 1 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 2 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 3 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 4 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 5 Then
                     weather = weather & "mist"
-                ElseIf rand2 = 6 Then
+                ElseIf draw = 6 Then
                     weather = weather & "rainy"
-                ElseIf rand2 = 7 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 8 Then
-                    weather = weather & rand2.ToString
-                ElseIf rand2 = 9 Then
+                ElseIf draw = 7 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 8 Then
+                    weather = weather & draw.ToString
+                ElseIf draw = 9 Then
                     weather = weather & "tropic"
 
-                ElseIf rand2 = 10 Then
+                ElseIf draw = 10 Then
                     weather = weather & "wet"
 
                 End If
@@ -2124,12 +2124,12 @@ Class Mission
             _fogofwar = val
         End Set
     End Property
-    Public Property AI__attivata() As Boolean
+    Public Property AI_attivata() As Boolean
         Get
-            Return AI_attivata
+            Return _ai_attivata
         End Get
         Set(ByVal val As Boolean)
-            AI_attivata = val
+            _ai_attivata = val
         End Set
     End Property
 
