@@ -585,10 +585,6 @@ End Sub
 
 Sub ReinforcementsFormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs)
 	
-	Dim vero As Integer
-	' False converts to 0, so GetLength(vero) is the length of the Find result.
-	vero = False
-	
 	Dim k As Integer
 	Dim nodo() As TreeNode
 	Dim nomeid As Integer
@@ -597,7 +593,7 @@ Sub ReinforcementsFormClosed(ByVal sender As Object, ByVal e As System.Windows.F
 	For k = 0 To _mission.superst
         ' A node's key is its entity's MID, and entity k has MID k + 1. Only the first match is used.
         nodo = Superstiti.Nodes.Find(k + 1, True)
-		If (nodo.GetLength(vero) > 0) Then
+		If (nodo.Length > 0) Then
 			If nodo(0).Checked = False Then
 				nomeid = (nodo(0).Name)
 				
@@ -616,7 +612,7 @@ Sub ReinforcementsFormClosed(ByVal sender As Object, ByVal e As System.Windows.F
 	For k = _mission.superst + 1 To total - 1
 		
         nodo = Rinforzi.Nodes.Find(k + 1, True)
-		If (nodo.GetLength(vero) > 0) Then
+		If (nodo.Length > 0) Then
 			If nodo(0).Checked = False Then
 				nomeid = nodo(0).Name
 				For m = 0 To _mission._entitymanager._entities.Count - 1
