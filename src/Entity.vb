@@ -119,19 +119,16 @@ Class Entity
     End Sub
     Public Function getHex(ByVal hex As Integer) As String
         ' Example: 32770 gives "0x8002". Values above 65535 give more than four digits.
-        Dim tmpHex As String = "0x" + String.Format("{0:x4}", hex)
-        Return tmpHex
+        Return "0x" + String.Format("{0:x4}", hex)
     End Function
     Public Function getHexString() As String
-        Dim tmphex As String = "0x" + String.Format("{0:x4}", _hex)
-        Return tmphex
+        Return "0x" + String.Format("{0:x4}", _hex)
     End Function
     Private Function getPosition() As String
-        Dim Position As String = "{Position " + Local.FloatToString(_position.X.ToString) + " " + Local.FloatToString(_position.Y.ToString) + "}"
-        Return Position
+        Return "{Position " + Local.FloatToString(_position.X) + " " + Local.FloatToString(_position.Y) + "}"
     End Function
     Private Function getTurn() As String
-        Return "{xform zl " + Local.FloatToString(_turn.ToString) + "}"
+        Return "{xform zl " + Local.FloatToString(_turn) + "}"
     End Function
     Private Function getTexMod() As String
         If (_texmoddir Is Nothing) OrElse (_texmodnum Is Nothing) Then
@@ -193,7 +190,7 @@ Class Entity
         If _fuelbag <> -1 Then
             Definition += vbTab + vbTab + "{Chassis" + vbCrLf
             Definition += vbTab + vbTab + vbTab + "{FuelBag" + vbCrLf
-            Definition += vbTab + vbTab + vbTab + vbTab + "{Remain " + Local.FloatToString(Trim(_fuelbag)) + "}" + vbCrLf
+            Definition += vbTab + vbTab + vbTab + vbTab + "{Remain " + Local.FloatToString(_fuelbag) + "}" + vbCrLf
             Definition += vbTab + vbTab + vbTab + "}" + vbCrLf
             Definition += vbTab + vbTab + "}" + vbCrLf
 

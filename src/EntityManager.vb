@@ -91,8 +91,8 @@ Class EntityManager
         Heading = Heading + CSng(_map.rand.Next Mod _headingvariation - _map.rand.Next Mod _headingvariation)
         'position trailers near the parent
         If entitytype.category = 7 Then
-            Position.X = entitytype.parent.Position.X + CSng(100)
-            Position.Y = entitytype.parent.Position.Y + CSng(100)
+            Position.X = entitytype.parent.Position.X + 100
+            Position.Y = entitytype.parent.Position.Y + 100
             Heading = entitytype.parent.Turn
         End If
         '// add the entity to the list of entities

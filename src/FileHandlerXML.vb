@@ -256,7 +256,7 @@ Friend Class FileHandlerXML
   ' Always four bounds, indices 0 to 3; ReadMaps sets them back by position.
   For i As Integer = 0 To 3
    bound = Me._xmldoc.CreateElement("bound")
-   bound.InnerText = Local.FloatToString(CSng(map.getBound(i).ToString()))
+   bound.InnerText = Local.FloatToString(map.getBound(i))
    mapbounds.AppendChild(bound)
   Next
 

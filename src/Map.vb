@@ -116,10 +116,10 @@ Friend Class Map
         If line Is Nothing Then line = FindData("CameraBound")
 
         tokens = line.Split(" "c)
-        _bounds(0) = Single.Parse(CStr(Local.StringToFloat(tokens(0).Trim)))
-        _bounds(1) = Single.Parse(CStr(Local.StringToFloat(tokens(1).Trim)))
-        _bounds(2) = Single.Parse(CStr(Local.StringToFloat(tokens(2).Trim)))
-        _bounds(3) = Single.Parse(CStr(Local.StringToFloat(tokens(3).Trim)))
+        _bounds(0) = Local.StringToFloat(tokens(0).Trim)
+        _bounds(1) = Local.StringToFloat(tokens(1).Trim)
+        _bounds(2) = Local.StringToFloat(tokens(2).Trim)
+        _bounds(3) = Local.StringToFloat(tokens(3).Trim)
 
     End Sub
 
@@ -232,7 +232,7 @@ Friend Class Map
         Dim current As Single = _bounds(edge)
         Dim far As Single = _bounds(rollover(edge + 2))
 
-        Dim section, rx, ry, tmp As Single
+        Dim section, rx, ry, depth As Single
 
         If leftBound < rightBound Then
             ' The left inset is taken from the width already shrunk on the right. With side bounds
@@ -255,15 +255,15 @@ Friend Class Map
 
         ' Each Next returns 50 to 249, so the spawn line is jittered by -199 to 199 units around
         ' the inset near bound.
-        tmp = current + (rand.Next(50, 250) - rand.Next(50, 250))
+        depth = current + (rand.Next(50, 250) - rand.Next(50, 250))
 
         ' For Left and Right edges the depth runs along X; for Top and Bottom it runs along Y.
         If edge = Left OrElse edge = Right Then
-            rx = tmp
+            rx = depth
             ry = section
         Else
             rx = section
-            ry = tmp
+            ry = depth
         End If
 
         Dim location As New System.Drawing.PointF(rx, ry)
@@ -338,7 +338,7 @@ Friend Class Map
         Dim rightBound As Integer = CInt(_bounds(rollover(edge - 1)))
         Dim current As Integer = CInt(_bounds(edge))
         Dim far As Integer = CInt(_bounds(rollover(edge + 2)))
-        Dim section, tmp As Integer
+        Dim section As Integer
         Dim rx, ry As Single
 
         If leftBound < rightBound Then
@@ -353,14 +353,12 @@ Friend Class Map
             current -= offset
         End If
 
-        tmp = current
-
         If edge = Left OrElse edge = Right Then
-            rx = tmp
+            rx = current
             ry = section
         Else
             rx = section
-            ry = tmp
+            ry = current
         End If
 
         Dim location As New Drawing.PointF(rx, ry)

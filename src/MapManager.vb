@@ -109,8 +109,7 @@ Friend Class MapManager
                 End If
 
                 If possibles.Count > 0 Then
-                    Dim num As Integer = rand.Next(possibles.Count)
-                    Dim chosen As Map = CType(possibles.Item(num), Map)
+                    Dim chosen As Map = CType(possibles.Item(rand.Next(possibles.Count)), Map)
                     chosen.CopyMap()
                     Return chosen
                 End If
@@ -119,12 +118,10 @@ Friend Class MapManager
 
             ' Reached with no region filter or no match; with an empty list Next returns 0 and the
             ' index throws.
-            Dim num2 As Integer = rand.Next(_maps.Count)
+            Dim picked As Map = CType(_maps(rand.Next(_maps.Count)), Map)
+            picked.CopyMap()
 
-            Dim map2 As Map = CType(_maps(num2), Map)
-            map2.CopyMap()
-
-            Return map2
+            Return picked
         End If
     End Function
 
