@@ -163,7 +163,7 @@ Class Entity
         End If
         ' Parentless units, guns and their tows write Position and xform. A crew member's place
         ' comes from its seat Link.
-        If _parent Is Nothing Or _category = 0 Or _category = 7 Then
+        If _parent Is Nothing Or _category = CATEGORY_ARTILLERY Or _category = CATEGORY_TRUCK_TRANSPORT Then
             Definition += vbTab + vbTab + getPosition() + vbCrLf
             Definition += vbTab + vbTab + getTurn() + vbCrLf
         End If
@@ -178,7 +178,7 @@ Class Entity
         End If
         Definition += getExtender()
         ' Category 8 is written airborne at altitude 30, and getLink tags it hidden.
-        If _category = 8 Then
+        If _category = CATEGORY_AIR_FORCE Then
             Definition += vbTab + vbTab + "{DisableObstacles}" + vbCrLf
             Definition += vbTab + vbTab + "{Chassis ""airborne""" + vbCrLf
             Definition += vbTab + vbTab + vbTab + "{AirborneMode 1}" + vbCrLf
@@ -200,10 +200,10 @@ Class Entity
         End If
         ' Category 0 and trailers (7) both get emit_on_attack switched off. Only category 0 also
         ' switches off emit_passangers_on_enemy, spelled as the game expects.
-        If _category = 0 Then
+        If _category = CATEGORY_ARTILLERY Then
             Definition += vbTab + vbTab + "{Able ""-emit_on_attack"" ""-emit_passangers_on_enemy""}" + vbCrLf
         End If
-        If _category = 7 Then
+        If _category = CATEGORY_TRUCK_TRANSPORT Then
             Definition += vbTab + vbTab + "{Able ""-emit_on_attack""}" + vbCrLf
         End If
         ' _player must be set, because Nothing here throws.
@@ -216,11 +216,11 @@ Class Entity
         ' Order matters: a seated child is linked into its parent's seat first. A category 0
         ' vehicle reaches LinkTrailer only once EntityManager.getDefinition has set its trailer as
         ' Parent. It has no seat, so the first branch skips it.
-        If (Not _parent Is Nothing) And (Not _category = 7) And (Not _seat Is Nothing) Then
+        If (Not _parent Is Nothing) And (Not _category = CATEGORY_TRUCK_TRANSPORT) And (Not _seat Is Nothing) Then
             Return vbTab + "{Link " + getHex(_hex) + " {" + getHex(_parent.Hex) + " """ + _seat + """}}"
-        ElseIf (Not _parent Is Nothing) And (_category = 0) Then
+        ElseIf (Not _parent Is Nothing) And (_category = CATEGORY_ARTILLERY) Then
             Return vbTab + "{LinkTrailer " + getHex(_hex) + " " + getHex(_parent.Hex) + "}"
-        ElseIf _category = 8 Then
+        ElseIf _category = CATEGORY_AIR_FORCE Then
             Return vbTab + "{Tags ""hidden"" " + getHex(_hex) + "}"
         Else
             ' Returns Nothing when no link applies, e.g. for infantry, so callers must skip it.

@@ -232,31 +232,31 @@ Partial Class MainForm
 
         ' Region rule: a Soviet side means East Front, or Berlin after 24 April 1945. Otherwise it
         ' is North Africa from 25 June 1940 to 10 July 1943 inclusive, and Western Front outside
-        ' that range. Example: English against German on 1 June 1942 gives 3.
-        If _playernation = 3 OrElse _computernation = 3 Then
+        ' that range. Example: English against German on 1 June 1942 gives North Africa.
+        If _playernation = Player.USSR OrElse _computernation = Player.USSR Then
             If _date > New DateTime(1945, 4, 24) Then
-                _mapmanager.Region = 4 'Berlin
+                _mapmanager.Region = MapManager.Berlin
             Else
-                _mapmanager.Region = 2 'East Front
+                _mapmanager.Region = MapManager.EasternEurope
             End If
         Else
             If _date >= New DateTime(1940, 6, 25) And _date <= New DateTime(1943, 7, 10) Then
-                _mapmanager.Region = 3 'North Africa
+                _mapmanager.Region = MapManager.NorthAfrica
             Else
-                _mapmanager.Region = 1 'Western Front
+                _mapmanager.Region = MapManager.WesternEurope
             End If
         End If
 
         ' Months 12, 1 and 2 give winter; 3 to 5 spring; 6 to 8 summer; 9 to 11 autumn. Example:
-        ' 15 September gives 4.
+        ' 15 September gives autumn.
         If _date.Month < 3 OrElse _date.Month > 11 Then
-            _mapmanager.Season = 1 'Winter
+            _mapmanager.Season = MapManager.Winter
         ElseIf _date.Month > 2 And _date.Month < 6 Then
-            _mapmanager.Season = 2 'Spring
+            _mapmanager.Season = MapManager.Spring
         ElseIf _date.Month > 5 And _date.Month < 9 Then
-            _mapmanager.Season = 3 'Summer
+            _mapmanager.Season = MapManager.Summer
         Else
-            _mapmanager.Season = 4 'Autumn
+            _mapmanager.Season = MapManager.Autumn
         End If
         _mapmanager.Bloccamappa = _bloccamappa
         ' This is the index into _mapmanager._maps last set by MappeSelectedIndexChanged. It stays
@@ -498,13 +498,13 @@ Partial Class MainForm
             ' whose entry date is still after the selection sets MinDate. Example: English against
             ' Soviet on 1 June 1940 skips the English branch and sets MinDate to 21 June 1941. In
             ' every other case MinDate returns to 1 September 1939.
-            If (_playernation = 1 OrElse _computernation = 1) AndAlso datum.CompareTo(frankreich) < 0 Then
+            If (_playernation = Player.UK OrElse _computernation = Player.UK) AndAlso datum.CompareTo(frankreich) < 0 Then
                 calendar.MinDate = frankreich
-            ElseIf (_playernation = 2 OrElse _computernation = 2) AndAlso datum.CompareTo(usa) < 0 Then
+            ElseIf (_playernation = Player.USA OrElse _computernation = Player.USA) AndAlso datum.CompareTo(usa) < 0 Then
                 calendar.MinDate = usa
-            ElseIf (_playernation = 3 OrElse _computernation = 3) AndAlso datum.CompareTo(usssr) < 0 Then
+            ElseIf (_playernation = Player.USSR OrElse _computernation = Player.USSR) AndAlso datum.CompareTo(usssr) < 0 Then
                 calendar.MinDate = usssr
-            ElseIf (_playernation = 4 OrElse _computernation = 4) AndAlso datum.CompareTo(start1939) < 0 Then
+            ElseIf (_playernation = Player.Germany OrElse _computernation = Player.Germany) AndAlso datum.CompareTo(start1939) < 0 Then
                 calendar.MinDate = start1939
             Else
                 calendar.MinDate = start1939
@@ -941,22 +941,22 @@ Partial Class MainForm
                 End If
 
                 stringaTerrain &= vbCrLf & "FRONT" & vbCrLf
-                If _mapmanager._maps.Item(i).region = 1 Then
+                If _mapmanager._maps.Item(i).region = MapManager.WesternEurope Then
                     stringaTerrain &= "Western Front" & vbCrLf
-                ElseIf _mapmanager._maps.Item(i).region = 2 Then
+                ElseIf _mapmanager._maps.Item(i).region = MapManager.EasternEurope Then
                     stringaTerrain &= "East Front" & vbCrLf
-                ElseIf _mapmanager._maps.Item(i).region = 3 Then
+                ElseIf _mapmanager._maps.Item(i).region = MapManager.NorthAfrica Then
                     stringaTerrain &= "North Africa" & vbCrLf
                 Else
                     stringaTerrain &= "Berlin" & vbCrLf
                 End If
 
                 stringaTerrain &= vbCrLf & "SEASON" & vbCrLf
-                If _mapmanager._maps.Item(i).season = 1 Then
+                If _mapmanager._maps.Item(i).season = MapManager.Winter Then
                     stringaTerrain &= "Winter" & vbCrLf
-                ElseIf _mapmanager._maps.Item(i).season = 2 Then
+                ElseIf _mapmanager._maps.Item(i).season = MapManager.Spring Then
                     stringaTerrain &= "Spring" & vbCrLf
-                ElseIf _mapmanager._maps.Item(i).season = 3 Then
+                ElseIf _mapmanager._maps.Item(i).season = MapManager.Summer Then
                     stringaTerrain &= "Summer" & vbCrLf
                 Else
                     stringaTerrain &= "Autumn" & vbCrLf
@@ -978,10 +978,10 @@ Partial Class MainForm
 	
     Public Sub StoricoCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
         If sender.Checked Then
-            If _playernation = 1 Or _computernation = 1 Then
-            ElseIf _playernation = 2 Or _computernation = 2 Then
-            ElseIf _playernation = 3 Or _computernation = 3 Then
-            ElseIf _playernation = 4 Or _computernation = 4 Then
+            If _playernation = Player.UK Or _computernation = Player.UK Then
+            ElseIf _playernation = Player.USA Or _computernation = Player.USA Then
+            ElseIf _playernation = Player.USSR Or _computernation = Player.USSR Then
+            ElseIf _playernation = Player.Germany Or _computernation = Player.Germany Then
             End If
         End If
     End Sub

@@ -223,11 +223,11 @@ Class Mission
 
             pl = _players(p)
 
-            If (pl.Nation = 1) Then
+            If (pl.Nation = Player.UK) Then
                 nazione.Add("ENGLISH")
-            ElseIf (pl.Nation = 2) Then
+            ElseIf (pl.Nation = Player.USA) Then
                 nazione.Add("AMERICAN")
-            ElseIf (pl.Nation = 3) Then
+            ElseIf (pl.Nation = Player.USSR) Then
                 nazione.Add("SOVIET")
             Else
                 nazione.Add("GERMAN")
@@ -618,13 +618,13 @@ Class Mission
                 ' Region 3 prefers texture "d", and season 1 texture "1", when the type offers
                 ' them. Outside season 1, an entity still carrying "1" gets a random texture from
                 ' its type instead.
-                If _map.Region = 3 AndAlso entitytype.hasTexNumber("d") Then
+                If _map.Region = MapManager.NorthAfrica AndAlso entitytype.hasTexNumber("d") Then
                     entity2.TexModNum = "d"
-                ElseIf _map.Season = 1 AndAlso entitytype.hasTexNumber("1") Then
+                ElseIf _map.Season = MapManager.Winter AndAlso entitytype.hasTexNumber("1") Then
                     entity2.TexModNum = "1"
                 Else
 
-                    If _map.Season <> 1 Then
+                    If _map.Season <> MapManager.Winter Then
                         If (entity2.TexModNum Is Nothing = False) Then
                             If entity2.TexModNum.Equals("1") Then
                                 entity2.TexModNum = entitytype.getTexNumber(_map.rand)
@@ -1745,7 +1745,7 @@ Class Mission
             e = _entitymanager.getEntity(cnt)
             ' Category 7 tows have a parent, so they get their orders from getTracks instead.
             If ((e.Parent Is Nothing) = True And _
-                ((e.squad Is Nothing) = True) And ((e.Category <> 0) And (e.Category <> 8))) Or (e.Type = "155gpf") Then
+                ((e.squad Is Nothing) = True) And ((e.Category <> Entity.CATEGORY_ARTILLERY) And (e.Category <> Entity.CATEGORY_AIR_FORCE))) Or (e.Type = "155gpf") Then
                 ' And binds tighter than Or, so this reads (not standby and player 0) or player 1.
                 ' Player 1 always gets orders; Standbyorders only holds back player 0.
                 If (_standbyorders = False And e.player.Index = 0 Or e.player.Index = 1) Then result = result & getAction(e.Human, e.MID, e.player, e.Category, e.Parent, Nothing)
@@ -1850,7 +1850,7 @@ Class Mission
         risultato = ""
         For cnt = 0 To _entitymanager.getCount - 1
             e = _entitymanager.getEntity(cnt)
-            If (e.Category = 7 And (e.Parent Is Nothing = False)) Then
+            If (e.Category = Entity.CATEGORY_TRUCK_TRANSPORT And (e.Parent Is Nothing = False)) Then
                 If (_standbyorders = False And e.player.Index = 0 Or e.player.Index = 1) Then
                     primo = primo + 1
                     ctr2 = ctr2 + 100
@@ -2029,7 +2029,7 @@ Class Mission
         time = _map.rand.Next(6)
         draw = _map.rand.Next(4)
 
-        If _map.Season = 1 Then
+        If _map.Season = MapManager.Winter Then
             If time = 0 Then
                 weather = "winter/day_snow"
             ElseIf time = 1 Then

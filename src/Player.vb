@@ -39,12 +39,12 @@ Friend Class Player
                 ' Each player has six flags in _gruppo_tattico, starting at _index * 6 (index 1
                 ' uses items 6 to 11). Because Or is used rather than OrElse, all six items are
                 ' read, so the list needs at least 6 * (_index + 1) entries.
-                If (_gruppo_tattico.Item(0 + _index * 6) AndAlso vt.category = 6) Or _
-                    (_gruppo_tattico.Item(1 + _index * 6) AndAlso vt.category = 1) Or _
-                    (_gruppo_tattico.Item(2 + _index * 6) AndAlso vt.category = 2) Or _
-                    (_gruppo_tattico.Item(3 + _index * 6) AndAlso (vt.category = 3 Or vt.category = 4 Or vt.category = 5)) Or _
-                    (_gruppo_tattico.Item(4 + _index * 6) AndAlso (vt.category = 0 Or vt.category = 7)) Or _
-                    (_gruppo_tattico.Item(5 + _index * 6) AndAlso vt.category = 8) Then
+                If (_gruppo_tattico.Item(0 + _index * 6) AndAlso vt.category = Entity.CATEGORY_INFANTRY_SQUAD) Or _
+                    (_gruppo_tattico.Item(1 + _index * 6) AndAlso vt.category = Entity.CATEGORY_MOTORIZED) Or _
+                    (_gruppo_tattico.Item(2 + _index * 6) AndAlso vt.category = Entity.CATEGORY_MECHANIZED) Or _
+                    (_gruppo_tattico.Item(3 + _index * 6) AndAlso (vt.category = Entity.CATEGORY_TANK_UNITS_LIGHT Or vt.category = Entity.CATEGORY_TANK_UNITS_MEDIUM Or vt.category = Entity.CATEGORY_TANK_UNITS_HEAVY)) Or _
+                    (_gruppo_tattico.Item(4 + _index * 6) AndAlso (vt.category = Entity.CATEGORY_ARTILLERY Or vt.category = Entity.CATEGORY_TRUCK_TRANSPORT)) Or _
+                    (_gruppo_tattico.Item(5 + _index * 6) AndAlso vt.category = Entity.CATEGORY_AIR_FORCE) Then
                     ' Both ends of the range count as inside. Vehicles are never exempt from the
                     ' date check.
                     If datetime >= vt.startdate AndAlso datetime <= vt.enddate Then _vehicletypes.Add(vt)

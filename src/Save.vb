@@ -109,7 +109,7 @@ Class Save : Inherits FileHandler
                             End If
                             If ishuman Then
                                 'humans
-                                enm.Category = -1
+                                enm.Category = Entity.CATEGORY_INFANTRY_BATTALION
                             Else
                                 Dim unknowntype As Boolean = True
                                 'vehicles
