@@ -326,13 +326,13 @@ Partial Class MainForm
         ' four army flips all fail gets one army type drawn, as manual selection requires one.
         If _gruppo_tattico_casuale Then
 
-            Dim i As Integer = rand.Next(2)
-            Dim i_az As Integer = rand.Next(2)
-            Dim f As Integer
+            Dim artillery As Integer = rand.Next(2)
+            Dim aerial As Integer = rand.Next(2)
+            Dim flip As Integer
 
             For ii As Integer = 0 To 3
-                f = (rand.Next(0, 2))
-                If f = 1 Then
+                flip = (rand.Next(0, 2))
+                If flip = 1 Then
                     tiposquadre(ii) = True
                 Else
                     tiposquadre(ii) = False
@@ -340,25 +340,25 @@ Partial Class MainForm
             Next
             If Not (tiposquadre(0) Or tiposquadre(1) Or tiposquadre(2) Or tiposquadre(3)) Then tiposquadre(rand.Next(4)) = True
 
-            If i = 1 Then
+            If artillery = 1 Then
                 tiposquadre(4) = True
             Else
                 tiposquadre(4) = False
             End If
 
-            If i_az = 1 Then
+            If aerial = 1 Then
                 tiposquadre(5) = True
             Else
                 tiposquadre(5) = False
             End If
 
-            Dim i2 As Integer = rand.Next(2)
-            Dim i2_az As Integer = rand.Next(2)
-            Dim f2 As Integer
+            Dim artillery2 As Integer = rand.Next(2)
+            Dim aerial2 As Integer = rand.Next(2)
+            Dim flip2 As Integer
 
             For ii As Integer = 6 To 9
-                f2 = (rand.Next(0, 2))
-                If f2 = 1 Then
+                flip2 = (rand.Next(0, 2))
+                If flip2 = 1 Then
                     tiposquadre(ii) = True
                 Else
                     tiposquadre(ii) = False
@@ -366,33 +366,33 @@ Partial Class MainForm
             Next
             If Not (tiposquadre(6) Or tiposquadre(7) Or tiposquadre(8) Or tiposquadre(9)) Then tiposquadre(6 + rand.Next(4)) = True
 
-            If i2 = 1 Then
+            If artillery2 = 1 Then
                 tiposquadre(10) = True
             Else
                 tiposquadre(10) = False
             End If
 
-            If i2_az = 1 Then
+            If aerial2 = 1 Then
                 tiposquadre(11) = True
             Else
                 tiposquadre(11) = False
             End If
 
-            Dim a As Integer
+            Dim level As Integer
             ' Next(12, 16) returns 12 to 15, so exactly one unit size is set for the human side.
             ' The AI draw below covers 16 to 19.
-            a = rand.Next(12, 16)
+            level = rand.Next(12, 16)
             For ii As Integer = 12 To 15
-                If ii = a Then
+                If ii = level Then
                     tiposquadre(ii) = True
                 Else
                     tiposquadre(ii) = False
                 End If
             Next
-            Dim a2 As Integer
-            a2 = rand.Next(16, 20)
+            Dim level2 As Integer
+            level2 = rand.Next(16, 20)
             For ii As Integer = 16 To 19
-                If ii = a2 Then
+                If ii = level2 Then
                     tiposquadre(ii) = True
                 Else
                     tiposquadre(ii) = False
