@@ -238,11 +238,11 @@ Class EntityManager
     ''' </summary>
     Public Function getEntityType(ByVal Index As Integer) As EntityType
         Dim entity As Entity = CType(_entities(Index), Entity)
-        Dim _entitytype As EntityType
+        Dim entitytype As EntityType
         For i As Integer = 0 To _vehicletypes.Count - 1
-            _entitytype = CType(_vehicletypes(i), EntityType)
-            If entity.Type.Equals(_entitytype.type) Then
-                Return _entitytype
+            entitytype = CType(_vehicletypes(i), EntityType)
+            If entity.Type.Equals(entitytype.type) Then
+                Return entitytype
             End If
         Next
         Return Nothing
@@ -253,11 +253,11 @@ Class EntityManager
     ''' </summary>
     Public Function findEntity(ByVal hex As String) As Entity
         Dim entity As Entity
-        Dim _hex As String
+        Dim entityhex As String
         For i As Integer = 0 To _entities.Count - 1
             entity = CType(_entities.Item(i), Entity)
-            _hex = "0x" + String.Format("{0:x4}", entity.Hex)
-            If _hex.Equals(hex) Then
+            entityhex = "0x" + String.Format("{0:x4}", entity.Hex)
+            If entityhex.Equals(hex) Then
                 Return entity
             End If
         Next

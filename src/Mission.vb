@@ -179,7 +179,7 @@ Class Mission
         End If
         Return p
     End Function
-    Public Sub AddNewUnits(ByVal _gruppo_tattico As ArrayList)
+    Public Sub AddNewUnits(ByVal gruppo_tattico As ArrayList)
 
         Dim cntvehicle As Integer
         Dim cntsquad As Integer
@@ -255,49 +255,49 @@ Class Mission
             ' from company up to brigade. If none is set, mincomp and maxcomp stay 0 and this
             ' player adds nothing to forze.
             For i = 12 + (4 And p = 1) To 15 + (4 And p = 1)
-                If (i = 12 + (4 And p = 1) And _gruppo_tattico(i)) Then
+                If (i = 12 + (4 And p = 1) And gruppo_tattico(i)) Then
                     mincomp = _companymin
                     maxcomp = _companymax
                     ' Artillery and air support flags are 4 and 5 for player 0, and 10 and 11 for
                     ' player 1. Random.Next excludes its upper bound, so the +1 makes the level
                     ' maximum reachable: with _companyartillery = 3 the count is 1, 2 or 3.
-                    If (((p = 0) And (_gruppo_tattico(4))) Or ((p = 1) And (_gruppo_tattico(10)))) Then
+                    If (((p = 0) And (gruppo_tattico(4))) Or ((p = 1) And (gruppo_tattico(10)))) Then
                         grupps = _map.rand.Next(1, _companyartillery + 1)
                     End If
-                    If (((p = 0) And (_gruppo_tattico(5))) Or ((p = 1) And (_gruppo_tattico(11)))) Then
+                    If (((p = 0) And (gruppo_tattico(5))) Or ((p = 1) And (gruppo_tattico(11)))) Then
                         veicolosup = _map.rand.Next(1, _companyaerial + 1)
                     End If
                     forze.Add(" Company level")
                     Exit For
-                ElseIf (i = 13 + (4 And p = 1) And _gruppo_tattico(i)) Then
+                ElseIf (i = 13 + (4 And p = 1) And gruppo_tattico(i)) Then
                     mincomp = _battalionmin
                     maxcomp = _battalionmax
-                    If (((p = 0) And (_gruppo_tattico(4))) Or ((p = 1) And (_gruppo_tattico(10)))) Then
+                    If (((p = 0) And (gruppo_tattico(4))) Or ((p = 1) And (gruppo_tattico(10)))) Then
                         grupps = _map.rand.Next(1, _battalionartillery + 1)
                     End If
-                    If (((p = 0) And (_gruppo_tattico(5))) Or ((p = 1) And (_gruppo_tattico(11)))) Then
+                    If (((p = 0) And (gruppo_tattico(5))) Or ((p = 1) And (gruppo_tattico(11)))) Then
                         veicolosup = _map.rand.Next(1, _battalionaerial + 1)
                     End If
                     forze.Add(" Battalion level")
                     Exit For
-                ElseIf (i = 14 + (4 And p = 1) And _gruppo_tattico(i)) Then
+                ElseIf (i = 14 + (4 And p = 1) And gruppo_tattico(i)) Then
                     mincomp = _regimentmin
                     maxcomp = _regimentmax
-                    If (((p = 0) And (_gruppo_tattico(4))) Or ((p = 1) And (_gruppo_tattico(10)))) Then
+                    If (((p = 0) And (gruppo_tattico(4))) Or ((p = 1) And (gruppo_tattico(10)))) Then
                         grupps = _map.rand.Next(1, _regimentartillery + 1)
                     End If
-                    If (((p = 0) And (_gruppo_tattico(5))) Or ((p = 1) And (_gruppo_tattico(11)))) Then
+                    If (((p = 0) And (gruppo_tattico(5))) Or ((p = 1) And (gruppo_tattico(11)))) Then
                         veicolosup = _map.rand.Next(1, _regimentaerial + 1)
                     End If
                     forze.Add(" Regiment level")
                     Exit For
-                ElseIf (i = 15 + (4 And p = 1) And _gruppo_tattico(i)) Then
+                ElseIf (i = 15 + (4 And p = 1) And gruppo_tattico(i)) Then
                     mincomp = _brigademin
                     maxcomp = _brigademax
-                    If (((p = 0) And (_gruppo_tattico(4))) Or ((p = 1) And (_gruppo_tattico(10)))) Then
+                    If (((p = 0) And (gruppo_tattico(4))) Or ((p = 1) And (gruppo_tattico(10)))) Then
                         grupps = _map.rand.Next(1, _brigadeartillery + 1)
                     End If
-                    If (((p = 0) And (_gruppo_tattico(5))) Or ((p = 1) And (_gruppo_tattico(11)))) Then
+                    If (((p = 0) And (gruppo_tattico(5))) Or ((p = 1) And (gruppo_tattico(11)))) Then
                         veicolosup = _map.rand.Next(1, _brigadeaerial + 1)
                     End If
                     forze.Add(" Brigade level")
@@ -311,7 +311,7 @@ Class Mission
             veicoli = 0
             truppe = 0
             truppefanteria = 0
-            If (((_gruppo_tattico(0)) And (p = 0)) Or ((_gruppo_tattico(6)) And (p = 1))) Then
+            If (((gruppo_tattico(0)) And (p = 0)) Or ((gruppo_tattico(6)) And (p = 1))) Then
                 ' _unitsinfantry is a percentage of cntveh, rounded up: cntveh 12 and
                 ' _unitsinfantry 40 give 4.8, so 5 infantry squads. Flag 0 (player 0) or flag 6
                 ' (player 1) enables infantry.
@@ -319,7 +319,7 @@ Class Mission
             End If
             ' Flags 1 to 3 (player 0) or 7 to 9 (player 1) enable vehicles, which take the rest of
             ' cntveh. With none of them set, the whole count becomes infantry.
-            If ((p = 0) And ((_gruppo_tattico(1)) Or (_gruppo_tattico(2)) Or (_gruppo_tattico(3)))) Or ((p = 1) And ((_gruppo_tattico(7)) Or (_gruppo_tattico(8)) Or (_gruppo_tattico(9)))) Then
+            If ((p = 0) And ((gruppo_tattico(1)) Or (gruppo_tattico(2)) Or (gruppo_tattico(3)))) Or ((p = 1) And ((gruppo_tattico(7)) Or (gruppo_tattico(8)) Or (gruppo_tattico(9)))) Then
                 truppe = cntveh - truppefanteria
             Else
                 truppefanteria = cntveh
@@ -336,7 +336,7 @@ Class Mission
 
                 ' Without the infantry flag, the infantry share moves into the vehicle target
                 ' instead of being dropped.
-                If _gruppo_tattico(0) Then
+                If gruppo_tattico(0) Then
                     If truppefanteria > truppedacomprare Then
                         truppefanteria = truppefanteria - truppedacomprare
                     Else
@@ -353,7 +353,7 @@ Class Mission
                 End If
             Else
                 ' Same rule for player 1 with flag 6.
-                If _gruppo_tattico(6) = False Then
+                If gruppo_tattico(6) = False Then
                     truppe = truppe + truppefanteria
                     truppefanteria = 0
                 End If

@@ -26,7 +26,7 @@ Friend Class Player
     ''' Appends the matching types to the existing lists and never clears them, so calling this
     ''' again adds duplicates.
     ''' </summary>
-    Public Sub AddTypes(ByVal vehicletypes As ArrayList, ByVal squadtypes As ArrayList, ByVal datetime As Date, ByVal _gruppo_tattico As ArrayList)
+    Public Sub AddTypes(ByVal vehicletypes As ArrayList, ByVal squadtypes As ArrayList, ByVal datetime As Date, ByVal gruppo_tattico As ArrayList)
         Dim nullDate As New Date(1900, 1, 1)
         Dim i As Integer
         Dim vt As EntityType
@@ -36,15 +36,15 @@ Friend Class Player
         For i = 0 To vehicletypes.Count - 1
             vt = CType(vehicletypes(i), EntityType)
             If vt.nation = _nation Then
-                ' Each player has six flags in _gruppo_tattico, starting at _index * 6 (index 1
+                ' Each player has six flags in gruppo_tattico, starting at _index * 6 (index 1
                 ' uses items 6 to 11). Because Or is used rather than OrElse, all six items are
                 ' read, so the list needs at least 6 * (_index + 1) entries.
-                If (_gruppo_tattico.Item(0 + _index * 6) AndAlso vt.category = Entity.CATEGORY_INFANTRY_SQUAD) Or _
-                    (_gruppo_tattico.Item(1 + _index * 6) AndAlso vt.category = Entity.CATEGORY_MOTORIZED) Or _
-                    (_gruppo_tattico.Item(2 + _index * 6) AndAlso vt.category = Entity.CATEGORY_MECHANIZED) Or _
-                    (_gruppo_tattico.Item(3 + _index * 6) AndAlso (vt.category = Entity.CATEGORY_TANK_UNITS_LIGHT Or vt.category = Entity.CATEGORY_TANK_UNITS_MEDIUM Or vt.category = Entity.CATEGORY_TANK_UNITS_HEAVY)) Or _
-                    (_gruppo_tattico.Item(4 + _index * 6) AndAlso (vt.category = Entity.CATEGORY_ARTILLERY Or vt.category = Entity.CATEGORY_TRUCK_TRANSPORT)) Or _
-                    (_gruppo_tattico.Item(5 + _index * 6) AndAlso vt.category = Entity.CATEGORY_AIR_FORCE) Then
+                If (gruppo_tattico.Item(0 + _index * 6) AndAlso vt.category = Entity.CATEGORY_INFANTRY_SQUAD) Or _
+                    (gruppo_tattico.Item(1 + _index * 6) AndAlso vt.category = Entity.CATEGORY_MOTORIZED) Or _
+                    (gruppo_tattico.Item(2 + _index * 6) AndAlso vt.category = Entity.CATEGORY_MECHANIZED) Or _
+                    (gruppo_tattico.Item(3 + _index * 6) AndAlso (vt.category = Entity.CATEGORY_TANK_UNITS_LIGHT Or vt.category = Entity.CATEGORY_TANK_UNITS_MEDIUM Or vt.category = Entity.CATEGORY_TANK_UNITS_HEAVY)) Or _
+                    (gruppo_tattico.Item(4 + _index * 6) AndAlso (vt.category = Entity.CATEGORY_ARTILLERY Or vt.category = Entity.CATEGORY_TRUCK_TRANSPORT)) Or _
+                    (gruppo_tattico.Item(5 + _index * 6) AndAlso vt.category = Entity.CATEGORY_AIR_FORCE) Then
                     ' Both ends of the range count as inside. Vehicles are never exempt from the
                     ' date check.
                     If datetime >= vt.startdate AndAlso datetime <= vt.enddate Then _vehicletypes.Add(vt)
