@@ -135,10 +135,8 @@ Class SquadManager
         ' The commander is added first, so Commander index 0 points at it.
         member = squad.AddMember(_entitymanager.AddHuman(entitytype.commander, player, squad, zoneposition))
         squad.Commander = 0
-        Dim tmp As String
         For i As Integer = 0 To entitytype.members.Count - 1
-            tmp = entitytype.members.Item(i).ToString
-            squad.AddMember(_entitymanager.AddHuman(tmp, player, squad, zoneposition))
+            squad.AddMember(_entitymanager.AddHuman(entitytype.members.Item(i).ToString, player, squad, zoneposition))
         Next
     End Sub
     Public Function getCount() As Integer

@@ -347,7 +347,6 @@ End Sub
 Sub SuperstitiNodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
 	' Level 0 nodes are categories with no entity behind them.
 	If e.Node.Level > 0 Then
-	Dim squadre As ArrayList = _mission._entitymanager._squadmanager._squads
 	Dim k As String()
 	Dim equipaggiamento As String()
 	Dim trennen As Char()
@@ -409,7 +408,6 @@ Sub RinforziNodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windo
 End Sub
 
 Sub PlotoneNodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
-	Dim squadre As ArrayList = _mission._entitymanager._squadmanager._squads
 	Dim k As String()
 	Dim equipaggiamento As String()
 	Dim trennen As Char()
@@ -538,11 +536,11 @@ If e.Action <> TreeViewAction.Unknown Then
                 ' neutral.
                 _mission.productionreserve += (restanti.Item(e.Node.Name - 1).cost / 2)
             End If
-			Dim i As TreeNodeCollection = e.Node.Nodes
-			For k = 0 To i.Count - 1
+			Dim children As TreeNodeCollection = e.Node.Nodes
+			For k = 0 To children.Count - 1
                 ' Crew follow their platform, so they are kept or dropped with it when the form
                 ' closes.
-                i(k).Checked = e.Node.Checked
+                children(k).Checked = e.Node.Checked
 			Next
 		End If
 		production.Text = _mission.productionreserve.ToString
@@ -573,9 +571,9 @@ Sub RinforziAfterCheck(sender As Object, e As System.Windows.Forms.TreeViewEvent
             Else
                 _mission.productionreserve += restanti.Item(e.Node.Name - 1).cost
             End If
-            Dim i As TreeNodeCollection = e.Node.Nodes
-            For k = 0 To i.Count - 1
-                i(k).Checked = e.Node.Checked
+            Dim children As TreeNodeCollection = e.Node.Nodes
+            For k = 0 To children.Count - 1
+                children(k).Checked = e.Node.Checked
             Next
         End If
         production.Text = _mission.productionreserve.ToString
