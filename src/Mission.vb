@@ -470,9 +470,9 @@ Class Mission
                     Dim cntart As Integer
 
                     Dim veicoloart As EntityType, idart As Integer, entity2 As Entity
-                    Dim vto As String, vfa As String
+                    Dim artillerytype As String, artillerylabel As String
 
-                    vfa = "Artillery support "
+                    artillerylabel = "Artillery support "
                     ' The player's type list must hold at least one category 0 type; this loop
                     ' only ends when it draws one.
                     For cntart = 1 To grupps
@@ -497,15 +497,15 @@ Class Mission
                                     Exit For
                                 End If
                             Next
-                            vto = If(entity2.Parent, entity2).Type
+                            artillerytype = If(entity2.Parent, entity2).Type
                         Else
-                            vto = veicoloart.type
+                            artillerytype = veicoloart.type
                         End If
-                        FileArray.Add(";Forze " & nazione.Item(p) & Chr(9) & vfa & Chr(9) & vto & Chr(13))
+                        FileArray.Add(";Forze " & nazione.Item(p) & Chr(9) & artillerylabel & Chr(9) & artillerytype & Chr(13))
                         If p = 0 Then
-                            unita0.Add(vfa & vto)
+                            unita0.Add(artillerylabel & artillerytype)
                         Else
-                            unita1.Add(vfa & vto)
+                            unita1.Add(artillerylabel & artillerytype)
                         End If
 
                     Next
@@ -517,11 +517,11 @@ Class Mission
                     Dim aerei As EntityType
                     Dim iaa As Integer
                     Dim entity3 As Entity
-                    Dim vfb As String
-                    Dim vtb As String
+                    Dim airlabel As String
+                    Dim airtype As String
 
-                    vfb = "Air support "
-                    vtb = ""
+                    airlabel = "Air support "
+                    airtype = ""
                     For aa = 1 To veicolosup
                         ' The same rule applies to air support: the list must hold a category 8
                         ' type, or this loop does not end.
@@ -531,12 +531,12 @@ Class Mission
 
                         aerei = CType(pl.VehicleTypes.Item(iaa), EntityType)
                         entity3 = _entitymanager.AddVehicle(aerei, pl)
-                        vtb = entity3.Type
-                        FileArray.Add(";Forze " & nazione.Item(p) & Chr(9) & vfb & Chr(9) & vtb & Chr(13))
+                        airtype = entity3.Type
+                        FileArray.Add(";Forze " & nazione.Item(p) & Chr(9) & airlabel & Chr(9) & airtype & Chr(13))
                         If p = 0 Then
-                            unita0.Add(vfb & vtb)
+                            unita0.Add(airlabel & airtype)
                         Else
-                            unita1.Add(vfb & vtb)
+                            unita1.Add(airlabel & airtype)
                         End If
 
                     Next
