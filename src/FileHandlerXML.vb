@@ -277,12 +277,12 @@ Friend Class FileHandlerXML
   Dim mapbounds As XmlNodeList
   Dim zones As XmlNodeList
   Dim objectives As XmlNodeList
-  Dim apmap As Map
+  Dim map As Map
   Dim currzone As Zone
   Dim currpoint As Point3D
   For i As Integer = 0 To maproot.Count - 1
 
-   apmap = mapmanager.NewMap
+   map = mapmanager.NewMap
 
    If Not maproot.Item(i).SelectSingleNode("bounds") Is Nothing Then
     mapbounds = maproot.Item(i).SelectNodes("bounds/bound")
@@ -290,37 +290,37 @@ Friend Class FileHandlerXML
     ' Bounds are assigned by their order in the file, not by any attribute.
     For jj As Integer = 0 To mapbounds.Count - 1
      If Not mapbounds.Item(jj) Is Nothing Then
-      apmap.setBound(jj, Local.StringToFloat(mapbounds.Item(jj).InnerText))
+      map.setBound(jj, Local.StringToFloat(mapbounds.Item(jj).InnerText))
      End If
     Next
    End If
 
    If Not maproot.Item(i).SelectSingleNode("plan") Is Nothing Then
-    apmap.Plan = maproot.Item(i).SelectSingleNode("plan").InnerText
+    map.Plan = maproot.Item(i).SelectSingleNode("plan").InnerText
    End If
 
    If Not maproot.Item(i).SelectSingleNode("mapfilename") Is Nothing Then
-    apmap.MapFilename = maproot.Item(i).SelectSingleNode("mapfilename").InnerText
+    map.MapFilename = maproot.Item(i).SelectSingleNode("mapfilename").InnerText
    End If
 
    If Not maproot.Item(i).SelectSingleNode("sourcefilename1") Is Nothing Then
-    apmap.SourceFilename1 = maproot.Item(i).SelectSingleNode("sourcefilename1").InnerText
+    map.SourceFilename1 = maproot.Item(i).SelectSingleNode("sourcefilename1").InnerText
    End If
 
    If Not maproot.Item(i).SelectSingleNode("sourcefilename2") Is Nothing Then
-    apmap.Sourcefilename2 = maproot.Item(i).SelectSingleNode("sourcefilename2").InnerText
+    map.Sourcefilename2 = maproot.Item(i).SelectSingleNode("sourcefilename2").InnerText
    End If
 
    If Not maproot.Item(i).SelectSingleNode("category") Is Nothing Then
-    apmap.Category = Convert.ToInt32(maproot.Item(i).SelectSingleNode("category").InnerText)
+    map.Category = Convert.ToInt32(maproot.Item(i).SelectSingleNode("category").InnerText)
    End If
 
    If Not maproot.Item(i).SelectSingleNode("season") Is Nothing Then
-    apmap.Season = Convert.ToInt32(maproot.Item(i).SelectSingleNode("season").InnerText)
+    map.Season = Convert.ToInt32(maproot.Item(i).SelectSingleNode("season").InnerText)
    End If
 
    If Not maproot.Item(i).SelectSingleNode("region") Is Nothing Then
-    apmap.Region = Convert.ToInt32(maproot.Item(i).SelectSingleNode("region").InnerText)
+    map.Region = Convert.ToInt32(maproot.Item(i).SelectSingleNode("region").InnerText)
    End If
 
    If Not maproot.Item(i).SelectSingleNode("zones") Is Nothing Then
@@ -334,14 +334,14 @@ Friend Class FileHandlerXML
        ' map.
        currzone.Type = Convert.ToInt32(zones.Item(kk).Attributes("type").Value)
       End If
-      apmap.Zones(kk) = currzone
+      map.Zones(kk) = currzone
      Else
-      apmap.Zones(kk) = Nothing
+      map.Zones(kk) = Nothing
      End If
     Next
    Else
     ' Without a zones element, Zones is set to Nothing rather than left as NewMap made it.
-    apmap.Zones = Nothing
+    map.Zones = Nothing
    End If
 
    If Not maproot.Item(i).SelectSingleNode("objectives") Is Nothing Then
@@ -353,7 +353,7 @@ Friend Class FileHandlerXML
       If Not objectives.Item(kk).Attributes("desc") Is Nothing Then
        currpoint.Description = objectives.Item(kk).Attributes("desc").Value
       End If
-      apmap.Objectives.Add(currpoint)
+      map.Objectives.Add(currpoint)
      End If
     Next
    End If

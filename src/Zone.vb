@@ -12,9 +12,8 @@ Class Zone
         CenterY = (Y1 + Y2) / 2
     End Sub
     Sub New(ByVal coordinates As String)
-        Dim t As String = coordinates
         ' Expects X1 Y1 X2 Y2 separated by single spaces; fewer than four values throws.
-        Dim v() As String = t.Split(" ")
+        Dim v() As String = coordinates.Split(" ")
         X1 = StringToFloat(v(0))
         Y1 = StringToFloat(v(1))
         X2 = StringToFloat(v(2))
