@@ -347,14 +347,14 @@ End Sub
 Sub SuperstitiNodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
 	' Level 0 nodes are categories with no entity behind them.
 	If e.Node.Level > 0 Then
-	Dim k As String()
+	Dim words As String()
 	Dim equipaggiamento As String()
 	Dim trennen As Char()
 	Dim reader As IO.TextReader
     Dim zeile As String
 	
-	Dim h As String
-	Dim i As String
+	Dim itemtext As String
+	Dim segment As String
 	Dim j As Integer
 	Dim vedi As String
     equip.Items.Clear()
@@ -373,16 +373,16 @@ Sub SuperstitiNodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Win
 			' item "bandage" 3 gives bandage 3.
 			equipaggiamento = zeile.Split(trennen)
 			
-			h = ""
-			For Each i In equipaggiamento
+			itemtext = ""
+			For Each segment In equipaggiamento
 				
-					If i.Contains("item") Then
+					If segment.Contains("item") Then
 						
-						k = i.Split(" ")
-						For j = 1 To k.Length - 1
-							h += k(j).Replace("""", "") + " "
+						words = segment.Split(" ")
+						For j = 1 To words.Length - 1
+							itemtext += words(j).Replace("""", "") + " "
 						Next
-                        equip.Items.Add(h.Trim, False)
+                        equip.Items.Add(itemtext.Trim, False)
                         Exit For
                     End If
 				
@@ -408,14 +408,14 @@ Sub RinforziNodeMouseDoubleClick(ByVal sender As Object, ByVal e As System.Windo
 End Sub
 
 Sub PlotoneNodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.TreeNodeMouseClickEventArgs)
-	Dim k As String()
+	Dim words As String()
 	Dim equipaggiamento As String()
 	Dim trennen As Char()
 	Dim reader As IO.TextReader
     Dim zeile As String
 	
-	Dim h As String
-	Dim i As String
+	Dim itemtext As String
+	Dim segment As String
 	Dim j As Integer
 	
 	If Not (restanti(e.Node.Name - 1).inventory Is Nothing) Then
@@ -427,16 +427,16 @@ Sub PlotoneNodeMouseClick(ByVal sender As Object, ByVal e As System.Windows.Form
 		While zeile IsNot Nothing
 			equipaggiamento = zeile.Split(trennen)
 			
-			h = ""
-			For Each i In equipaggiamento
+			itemtext = ""
+			For Each segment In equipaggiamento
 				
-					If i.Contains("item") Then
+					If segment.Contains("item") Then
 						
-						k = i.Split(" ")
-						For j = 1 To k.Length - 1
-							h += k(j).Replace("""", "") + " "
+						words = segment.Split(" ")
+						For j = 1 To words.Length - 1
+							itemtext += words(j).Replace("""", "") + " "
 						Next
-                        equip.Items.Add(h.Trim, True)
+                        equip.Items.Add(itemtext.Trim, True)
                         Exit For
                     End If
 				
