@@ -633,7 +633,7 @@ Partial Class MainForm
 		Me.messaggi.TabIndex = 25
 		Me.messaggi.Text = "Message Reporting"
 		Me.messaggi.UseVisualStyleBackColor = true
-		AddHandler Me.messaggi.CheckedChanged, AddressOf Me.CheckBox3CheckedChanged
+		AddHandler Me.messaggi.CheckedChanged, AddressOf Me.MessaggiCheckedChanged
 		'
 		'checkBox2
 		'

@@ -867,7 +867,7 @@ Partial Class MainForm
     End Sub
 	
 	
-    Public Sub CheckBox3CheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
+    Public Sub MessaggiCheckedChanged(ByVal sender As Object, ByVal e As EventArgs)
         _messaggi = sender.checked
     End Sub
 
